@@ -1,0 +1,4 @@
+Partial Module CodeAlg
+
+
+End Module
