@@ -65,6 +65,20 @@ Partial Module CodeAlg
     End Sub
 
     ''' <summary>
+    ''' Кнопка1 closes the «О программе» window, which only hides it.
+    ''' </summary>
+    Public Sub Окно20Кнопка10_Click(sender As System.Object, e As System.EventArgs) Handles Окно20Кнопка10.Click
+        If RunProj.isINITIALIZATED Then Exit Sub
+        Dim Sob As PropertysSobyt
+        Sob = New PropertysSobyt(Окно20Кнопка10.MyObj, e, Nothing, "Клик")
+        '---------------------------------------------------------------------------------------
+        RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Visible = "Нет"
+        '---------------------------------------------------------------------------------------
+
+        Sob.Zavershit()
+    End Sub
+
+    ''' <summary>
     ''' The toolbar buttons below reuse the menu handlers instead of repeating their bodies.
     ''' Changing a menu handler therefore changes its toolbar button too.
     ''' </summary>

@@ -73,7 +73,7 @@ Public Sub Окно10КнопкаФайл0_Mousedown(ByVal sender As Object, ByV
         peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.Filenameplayed = peremens.RunProj.GetObjFromUniqName("Окно1.Окно открытия1").Props.Filename
         ' The image is set before calling the Play handler, which reads it to decide between
         ' playing and pausing.
-        peremens.RunProj.GetObjFromUniqName("Окно1.ИнструментПлей").Props.Image = "\Медиа\Play.png"
+        peremens.RunProj.GetObjFromUniqName("Окно1.ИнструментПлей").Props.Image = "Медиа\Play.png"
         Окно10ИнструментПлей0_Click(Окно10ИнструментПлей0, Nothing)
     End If
     e3.Zavershit()

@@ -123,4 +123,74 @@ Partial Module CodeAlg
         sobyt.Zavershit()
     End Sub
 
+    Sub Окно10НадписьБегунок0_Mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Окно10НадписьБегунок0.MouseDown
+        '//Если инициализируется то на выход. Заглушка
+        If RunProj.isINITIALIZATED Then : Exit Sub : End If
+
+        Dim sobyt As New PropertysSobyt(Окно10НадписьБегунок0.MyObj, e, Nothing, "Нажатие кнопки мыши")
+
+        ' The tick stops moving the marker while it is dragged; the press point is the
+        ' reference for every later move.
+        RunProj.GetObjFromUniqName("Окно1.Секундомер1").Props.Stop()
+        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value = "Нажали"
+        RunProj.GetObjFromUniqName("Окно1.ПамятьБегунок").Props.Value = sobyt.ParamyUp(MyZnak & "МЫШЬ X")
+
+        sobyt.Zavershit()
+    End Sub
+
+    Sub Окно10НадписьБегунок0_Mousemove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Окно10НадписьБегунок0.MouseMove
+        '//Если инициализируется то на выход. Заглушка
+        If RunProj.isINITIALIZATED Then : Exit Sub : End If
+
+        Dim sobyt As New PropertysSobyt(Окно10НадписьБегунок0.MyObj, e, Nothing, "Движение курсора")
+
+        If returnBoolean(CType(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value) = UCase("Нажали"), String)) Then
+            ' The marker follows the mouse, and the play position follows the marker by the
+            ' inverse of the tick's formula: with track X 20, width 300 and TotalPosition 600,
+            ' marker X 88 gives (88 + 7 - 20) * 2 = 150.
+            RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X = ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X, String)) + (sobyt.ParamyUp(MyZnak & "МЫШЬ X") - RunProj.GetObjFromUniqName("Окно1.ПамятьБегунок").Props.Value)
+            RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition = (ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X, String)) + 7 - RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.X) * (RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.TotalPosition / RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.Width)
+        End If
+
+        sobyt.Zavershit()
+    End Sub
+
+    Sub Окно20Окно20_Created(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно20Окно20.Created
+        '//Если инициализируется то на выход. Заглушка
+        If RunProj.isINITIALIZATED Then : Exit Sub : End If
+
+        Dim sobyt As New PropertysSobyt(Окно20Окно20.MyObj, e, Nothing, "Создание")
+
+        ' Окно2 lies exactly over Панель 2: Окно1's place plus the panel's, the panel's size.
+        RunProj.GetObjFromUniqName("Окно2.Окно2").Props.X = ToDouble(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.X) + RunProj.GetObjFromUniqName("Окно1.Панель 2").Props.X
+        RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Y = ToDouble(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Y) + RunProj.GetObjFromUniqName("Окно1.Панель 2").Props.Y
+        RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Width = RunProj.GetObjFromUniqName("Окно1.Панель 2").Props.Width
+        RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Height = RunProj.GetObjFromUniqName("Окно1.Панель 2").Props.Height
+
+        sobyt.Zavershit()
+    End Sub
+
+    Sub Окно20Медиа10_Created(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно20Медиа10.Created
+        '//Если инициализируется то на выход. Заглушка
+        If RunProj.isINITIALIZATED Then : Exit Sub : End If
+
+        Dim sobyt As New PropertysSobyt(Окно20Медиа10.MyObj, e, Nothing, "Создание")
+
+        ' From here on the tick polls the keys and moves the time and the marker.
+        RunProj.GetObjFromUniqName("Окно1.Секундомер1").Props.Start()
+
+        sobyt.Zavershit()
+    End Sub
+
+    Sub Окно20Медиа10_Doubleclick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно20Медиа10.DoubleClick
+        '//Если инициализируется то на выход. Заглушка
+        If RunProj.isINITIALIZATED Then : Exit Sub : End If
+
+        Dim sobyt As New PropertysSobyt(Окно20Медиа10.MyObj, e, Nothing, "Двойной клик")
+
+        Call Окно10КнопкаРазвернуть0_Mousedown(Окно10КнопкаРазвернуть0, Nothing)
+
+        sobyt.Zavershit()
+    End Sub
+
 End Module

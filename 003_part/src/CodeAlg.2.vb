@@ -1,5 +1,5 @@
 Partial Module CodeAlg
-    Sub Окно10КнопкаПерейти0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Sub Окно10КнопкаПерейти0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10КнопкаПерейти0.Click
 If RunProj.isINITIALIZATED = True Then
 Exit Sub
 End If

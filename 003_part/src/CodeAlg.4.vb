@@ -1,20 +1,20 @@
 Partial Module CodeAlg
 
 
-    Public WithEvents Окно10КнопкаПерейти0 As runB
+    Public WithEvents Окно10КнопкаПерейти0 As New runB
 
-    Public WithEvents Окно10ПамятьДляСозданияПутиФайла0 As runM
-    Public WithEvents Окно10ИнструментВверх0 As runMMs
-    Public WithEvents Окно10ИнструментОбновить0 As runMMs
-    Public WithEvents Окно10ИнструментСтоп0 As runMMs
-
-
-    Public WithEvents Окно10ИнструментКопировать0 As runMMs
-    Public WithEvents Окно10ИнструментВырезать0 As runMMs
-    Public WithEvents Окно10ИнструментВставить0 As runMMs
+    Public WithEvents Окно10ПамятьДляСозданияПутиФайла0 As New runM
+    Public WithEvents Окно10ИнструментВверх0 As New runMMs
+    Public WithEvents Окно10ИнструментОбновить0 As New runMMs
+    Public WithEvents Окно10ИнструментСтоп0 As New runMMs
 
 
-    Sub Окно10ИнструментВверх0_Click(sender As Object, e As System.EventArgs)
+    Public WithEvents Окно10ИнструментКопировать0 As New runMMs
+    Public WithEvents Окно10ИнструментВырезать0 As New runMMs
+    Public WithEvents Окно10ИнструментВставить0 As New runMMs
+
+
+    Sub Окно10ИнструментВверх0_Click(sender As Object, e As System.EventArgs) Handles Окно10ИнструментВверх0.Click
         ' заглушка
         If (RunProj.isINITIALIZATED) Then : Exit Sub : End If
         Dim Sobyt As New PropertysSobyt(Окно10ИнструментВверх0.MyObj, e, Nothing, "Клик")
@@ -28,7 +28,7 @@ Partial Module CodeAlg
     End Sub
 
 
-    Sub Окно10ИнструментОбновить0_Click(sender As Object, e As System.EventArgs)
+    Sub Окно10ИнструментОбновить0_Click(sender As Object, e As System.EventArgs) Handles Окно10ИнструментОбновить0.Click
         ' заглушка
         If (RunProj.isINITIALIZATED) Then : Exit Sub : End If
         Dim Sobyt As New PropertysSobyt(Окно10ИнструментОбновить0.MyObj, e, Nothing, "Клик")
@@ -39,7 +39,7 @@ Partial Module CodeAlg
 
     End Sub
 
-    Sub Окно10ИнструментСтоп0_Click(sender As Object, e As System.EventArgs)
+    Sub Окно10ИнструментСтоп0_Click(sender As Object, e As System.EventArgs) Handles Окно10ИнструментСтоп0.Click
         ' заглушка
         If (RunProj.isINITIALIZATED) Then : Exit Sub : End If
         Dim Sobyt As New PropertysSobyt(Окно10ИнструментСтоп0.MyObj, e, Nothing, "Клик")
@@ -53,7 +53,7 @@ Partial Module CodeAlg
 
     End Sub
 
-    Sub Окно10ИнструментКопировать0_Click(sender As Object, e As System.EventArgs)
+    Sub Окно10ИнструментКопировать0_Click(sender As Object, e As System.EventArgs) Handles Окно10ИнструментКопировать0.Click
         ' заглушка
         If (RunProj.isINITIALIZATED) Then : Exit Sub : End If
         Dim Sobyt As New PropertysSobyt(Окно10ИнструментКопировать0.MyObj, e, Nothing, "Клик")
@@ -72,7 +72,7 @@ Partial Module CodeAlg
 
     End Sub
 
-    Sub Окно10ИнструментВырезать0_Click(sender As Object, e As System.EventArgs)
+    Sub Окно10ИнструментВырезать0_Click(sender As Object, e As System.EventArgs) Handles Окно10ИнструментВырезать0.Click
         ' заглушка
         If (RunProj.isINITIALIZATED) Then : Exit Sub : End If
         Dim Sobyt As New PropertysSobyt(Окно10ИнструментВырезать0.MyObj, e, Nothing, "Клик")
@@ -85,7 +85,7 @@ Partial Module CodeAlg
 
     End Sub
 
-    Sub Окно10ИнструментВставить0_Click(sender As Object, e As System.EventArgs)
+    Sub Окно10ИнструментВставить0_Click(sender As Object, e As System.EventArgs) Handles Окно10ИнструментВставить0.Click
         ' заглушка
         If (RunProj.isINITIALIZATED) Then : Exit Sub : End If
         Dim Sobyt As New PropertysSobyt(Окно10ИнструментВставить0.MyObj, e, Nothing, "Клик")

@@ -1,7 +1,7 @@
 Partial Module CodeAlg
 
-    Public WithEvents Окно10ИнструментУдалить0 As runMMs
-    Public WithEvents Окно10Таблица10 As runTl
+    Public WithEvents Окно10ИнструментУдалить0 As New runMMs
+    Public WithEvents Окно10Таблица10 As New runTl
 
 
     Public Sub Окно10ИнструментУдалить0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10ИнструментУдалить0.Click

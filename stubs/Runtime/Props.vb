@@ -1,0 +1,350 @@
+' Replaces the run-time library of the generated code: an object's descriptor and its properties
+' and actions as the handlers use them (flags are "Да"/"Нет", numbers come as numbers or text).
+Public Class Props
+    Public obj As Object
+    Public UniqName As String = ""
+    Public MainForm As String = "Нет"
+    Public CancelClose As String = "Нет"
+    Public IntervalCount As Integer
+    Private ImageFile As String = ""
+
+    Public Sub New(ByVal obj As Object)
+        Me.obj = obj
+    End Sub
+
+    Public Shared Function Round(ByVal x As Object) As Double
+        Return Math.Round(ToDouble(x))
+    End Function
+
+    Private Shared Function Flag(ByVal b As Boolean) As String
+        Return If(b, "Да", "Нет")
+    End Function
+
+    ''' <summary>
+    ''' A value that is no number (a division by a zero length) leaves the coordinate as it is.
+    ''' </summary>
+    Private Shared Function Chislo(ByVal value As Object, ByVal old As Integer) As Integer
+        Dim d = ToDouble(value)
+        Return If(Double.IsNaN(d) OrElse Double.IsInfinity(d), old, CInt(d))
+    End Function
+
+#Region "Место и вид"
+    Public Property X As Object
+        Get
+            Return obj.Left
+        End Get
+        Set(ByVal value As Object)
+            obj.Left = Chislo(value, obj.Left)
+        End Set
+    End Property
+
+    Public Property Y As Object
+        Get
+            Return obj.Top
+        End Get
+        Set(ByVal value As Object)
+            obj.Top = Chislo(value, obj.Top)
+        End Set
+    End Property
+
+    Public Property Width As Object
+        Get
+            Return obj.Width
+        End Get
+        Set(ByVal value As Object)
+            obj.Width = Chislo(value, obj.Width)
+        End Set
+    End Property
+
+    Public Property Height As Object
+        Get
+            Return obj.Height
+        End Get
+        Set(ByVal value As Object)
+            obj.Height = Chislo(value, obj.Height)
+        End Set
+    End Property
+
+    Public Property Visible As String
+        Get
+            Return Flag(obj.Visible)
+        End Get
+        Set(ByVal value As String)
+            obj.Visible = DaOrNet(value)
+        End Set
+    End Property
+
+    Public Property Enabled As String
+        Get
+            Return Flag(obj.Enabled)
+        End Get
+        Set(ByVal value As String)
+            obj.Enabled = DaOrNet(value)
+        End Set
+    End Property
+
+    Public Property TopMost As String
+        Get
+            Return Flag(obj.TopMost)
+        End Get
+        Set(ByVal value As String)
+            obj.TopMost = DaOrNet(value)
+        End Set
+    End Property
+
+    Public Property Text As String
+        Get
+            Return obj.Text
+        End Get
+        Set(ByVal value As String)
+            obj.Text = value
+        End Set
+    End Property
+
+    Public Property Backcolor As Color
+        Get
+            Return obj.BackColor
+        End Get
+        Set(ByVal value As Color)
+            obj.BackColor = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The picture's file, relative to the program's folder, as it was given.
+    ''' </summary>
+    Public Property Image As String
+        Get
+            Return ImageFile
+        End Get
+        Set(ByVal value As String)
+            ImageFile = value
+            obj.Image = System.Drawing.Image.FromFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, value.Replace("\"c, Path.DirectorySeparatorChar)))
+        End Set
+    End Property
+
+    Public Property WindowState As String
+        Get
+            Return {"нормальный", "свернуто", "развернуто"}(obj.WindowState)
+        End Get
+        Set(ByVal value As String)
+            obj.WindowState = Array.IndexOf({"нормальный", "свернуто", "развернуто"}, LCase(value))
+        End Set
+    End Property
+
+    Public Sub Focus()
+        obj.Focus()
+    End Sub
+
+    Public Sub Show()
+        obj.Show()
+    End Sub
+
+    Public Sub Refresh()
+        obj.Refresh()
+    End Sub
+
+    Public Sub Start()
+        obj.Start()
+    End Sub
+
+    Public Sub [Stop]()
+        obj.Stop()
+    End Sub
+#End Region
+
+#Region "Текстовый документ"
+    Private ReadOnly Property Shrift As Font
+        Get
+            Return If(obj.SelectionFont, obj.Font)
+        End Get
+    End Property
+
+    Private Sub Stil(ByVal style As FontStyle, ByVal value As String)
+        obj.SelectionFont = New Font(Shrift, If(DaOrNet(value), Shrift.Style Or style, Shrift.Style And Not style))
+    End Sub
+
+    Public Property SelectionFontBold As String
+        Get
+            Return Flag(Shrift.Bold)
+        End Get
+        Set(ByVal value As String)
+            Stil(FontStyle.Bold, value)
+        End Set
+    End Property
+
+    Public Property SelectionFontItalic As String
+        Get
+            Return Flag(Shrift.Italic)
+        End Get
+        Set(ByVal value As String)
+            Stil(FontStyle.Italic, value)
+        End Set
+    End Property
+
+    Public Property SelectionFontUnderline As String
+        Get
+            Return Flag(Shrift.Underline)
+        End Get
+        Set(ByVal value As String)
+            Stil(FontStyle.Underline, value)
+        End Set
+    End Property
+
+    Public Property SelectionFontStrikeout As String
+        Get
+            Return Flag(Shrift.Strikeout)
+        End Get
+        Set(ByVal value As String)
+            Stil(FontStyle.Strikeout, value)
+        End Set
+    End Property
+
+    Public Property SelectionFontFamily As String
+        Get
+            Return Shrift.FontFamily.Name
+        End Get
+        Set(ByVal value As String)
+            obj.SelectionFont = New Font(value, Shrift.Size, Shrift.Style)
+        End Set
+    End Property
+
+    Public Property SelectionFontSize As Object
+        Get
+            Return Shrift.Size
+        End Get
+        Set(ByVal value As Object)
+            obj.SelectionFont = New Font(Shrift.FontFamily, CSng(ToDouble(value)), Shrift.Style)
+        End Set
+    End Property
+
+    Public Property SelectionColor As Color
+        Get
+            Return obj.SelectionColor
+        End Get
+        Set(ByVal value As Color)
+            obj.SelectionColor = value
+        End Set
+    End Property
+
+    Public Property SelectionBackColor As Color
+        Get
+            Return obj.SelectionBackColor
+        End Get
+        Set(ByVal value As Color)
+            obj.SelectionBackColor = value
+        End Set
+    End Property
+
+    Public Property SelectionIndent As Object
+        Get
+            Return obj.SelectionIndent
+        End Get
+        Set(ByVal value As Object)
+            obj.SelectionIndent = CInt(ToDouble(value))
+        End Set
+    End Property
+
+    Public WriteOnly Property SelectionAlignment As String
+        Set(ByVal value As String)
+            obj.SelectionAlignment = {HorizontalAlignment.Left, HorizontalAlignment.Center, HorizontalAlignment.Right}(Array.IndexOf({"слева", "центр", "справа"}, LCase(value)))
+        End Set
+    End Property
+
+    Public Property SelectedText As String
+        Get
+            Return obj.SelectedText
+        End Get
+        Set(ByVal value As String)
+            obj.SelectedText = value
+        End Set
+    End Property
+
+    Public Property InternetLink As String
+        Get
+            Return Flag(obj.DetectUrls)
+        End Get
+        Set(ByVal value As String)
+            obj.DetectUrls = DaOrNet(value)
+        End Set
+    End Property
+
+    Public Sub GoInternetLink(ByVal link As String)
+        Process.Start(link)
+    End Sub
+
+    ''' <summary>
+    ''' An RTF file keeps its formatting; any other file is read as plain text.
+    ''' </summary>
+    Public Sub OpenFile(ByVal file As String)
+        Dim text = IO.File.ReadAllText(file)
+        If text.StartsWith("{\rtf") Then obj.Rtf = text Else obj.Text = text
+    End Sub
+
+    ''' <summary>
+    ''' A .txt name is written as plain text, any other as RTF.
+    ''' </summary>
+    Public Sub SaveFile(ByVal file As String)
+        IO.File.WriteAllText(file, If(LCase(Path.GetExtension(file)) = ".txt", obj.Text, obj.Rtf))
+    End Sub
+
+    Public Sub Undo()
+        obj.Undo()
+    End Sub
+
+    Public Sub Redo()
+        obj.Redo()
+    End Sub
+
+    Public Sub Copy()
+        obj.Copy()
+    End Sub
+
+    Public Sub Cut()
+        obj.Cut()
+    End Sub
+
+    Public Sub Paste()
+        obj.Paste()
+    End Sub
+
+    Public Sub SelectAll()
+        obj.SelectAll()
+    End Sub
+#End Region
+
+#Region "Таблица"
+    Public Sub ColumnsWidth(ByVal column As Integer, ByVal width As Object)
+        obj.Columns(column).Width = CInt(ToDouble(width))
+    End Sub
+
+    ''' <summary>
+    ''' Rows and columns are numbered from 0.
+    ''' </summary>
+    Public Function ItemValue(ByVal row As Object, ByVal column As Integer) As String
+        Return obj.Rows(CInt(ToDouble(row))).Cells(column).Value
+    End Function
+
+    ''' <summary>
+    ''' The selected rows' numbers, comma-separated, in table order.
+    ''' </summary>
+    Public ReadOnly Property SelectedRows As String
+        Get
+            Return String.Join(",", CType(obj, DataGridView).SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) r.Index).OrderBy(Function(i) i))
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The rows as text: each row is ", " then its cells, quoted and joined by " | ";
+    ''' "" clears the table. Text that extends the rows already shown only adds the new rows.
+    ''' </summary>
+    Public Property Rows As String
+        Get
+            Return obj.TextRows
+        End Get
+        Set(ByVal value As String)
+            obj.SetRows(value)
+        End Set
+    End Property
+#End Region
+End Class
