@@ -53,14 +53,16 @@ Public Class PoleznieObj
 
 #Region "_Текст"
     ''' <summary>
-    ''' Parts are numbered from 1; an empty text has no parts.
+    ''' Parts are numbered from 1; an empty text has no parts, and a part that isn't there is "".
     ''' </summary>
     Public Function Splitcount(ByVal text As String, ByVal separator As String) As Integer
         Return If(text = "", 0, Strings.Split(text, separator).Length)
     End Function
 
     Public Function Split(ByVal text As String, ByVal separator As String, ByVal part As Object) As String
-        Return Strings.Split(text, separator)(CInt(ToDouble(part)) - 1)
+        Dim parts = Strings.Split(text, separator)
+        Dim n = CInt(ToDouble(part))
+        Return If(n >= 1 AndAlso n <= parts.Length, parts(n - 1), "")
     End Function
 
     Public Function Trimall(ByVal text As String) As String
@@ -100,7 +102,7 @@ Public Class PoleznieObj
     ''' The folder above; "" above a root.
     ''' </summary>
     Public Function Getparent(ByVal path As String) As String
-        Dim parent = Directory.GetParent(Put(path))
+        Dim parent = New DirectoryInfo(Put(path)).Parent
         Return If(parent Is Nothing, "", parent.FullName)
     End Function
 

@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("App"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+3d4b2d202a6cbf495306976860539e5b9324dc84"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+7a502acbaaafea948d04ad62a9de688139b7b03b"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("App"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("App"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0"),  _
