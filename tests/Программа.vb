@@ -6,7 +6,8 @@ Public Module Программа
     Private Поток As Thread
 
     ''' <summary>
-    ''' Runs the program's start and shows Окно1, once for all the tests.
+    ''' Runs the program's start and shows Окно1, once for all the tests. A dialog that no test
+    ''' answers is closed after a while, so that the test fails instead of waiting.
     ''' </summary>
     Public Sub Запустить()
         If Поток IsNot Nothing Then Return
@@ -14,6 +15,13 @@ Public Module Программа
         Поток = New Thread(Sub()
                                Инициализация()
                                Окно10Окно10.Show()
+                               Dim сторож As New System.Windows.Forms.Timer With {.Interval = 10000}
+                               AddHandler сторож.Tick, Sub()
+                                                           For Each окно In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+                                                               окно.Close()
+                                                           Next
+                                                       End Sub
+                               сторож.Start()
                                готово.Set()
                                Application.Run()
                            End Sub)
@@ -43,21 +51,21 @@ Public Module Программа
 
     ''' <summary>
     ''' The next dialog that opens is answered by its button кнопка, after текст is typed into its
-    ''' first box (a file's name), as a user would. Gives the dialog's title once it is answered.
+    ''' box for a file's name, as a user would. Gives the dialog's title once it is answered.
     ''' </summary>
     Public Function Ответить(ByVal кнопка As String, Optional ByVal текст As String = Nothing) As Runtime.CompilerServices.StrongBox(Of String)
         Dim заголовок As New Runtime.CompilerServices.StrongBox(Of String)
-        Dim окна = Application.OpenForms.Cast(Of Form).ToList
-        Dim часы As New System.Windows.Forms.Timer With {.Interval = 100}
+        Dim окна = Выполнить(Function() Application.OpenForms.Cast(Of Form).ToList)
+        Dim часы = Выполнить(Function() New System.Windows.Forms.Timer With {.Interval = 100})
         AddHandler часы.Tick, Sub()
                                   Dim окно = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) Not окна.Contains(f) AndAlso f.Visible)
                                   If окно Is Nothing Then Return
                                   часы.Stop()
                                   заголовок.Value = окно.Text
-                                  If текст IsNot Nothing Then Найти(Of ComboBox)(окно, Function(c) c.Visible).Last.Text = текст
+                                  If текст IsNot Nothing Then Найти(Of ComboBox)(окно, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).First.Text = текст
                                   Найти(Of Button)(окно, Function(b) b.Text = кнопка).First.PerformClick()
                               End Sub
-        часы.Start()
+        Выполнить(AddressOf часы.Start)
         Return заголовок
     End Function
 

@@ -1,5 +1,7 @@
 ' Replaces the run-time library of the generated code: its objects, each the Windows Forms class
 ' whose events the handlers name, with its descriptor MyObj and its Props.
+Imports System.Reflection
+Imports System.Text
 Imports System.Text.RegularExpressions
 
 ''' <summary>
@@ -22,15 +24,98 @@ Public Class runF
     End Sub
 End Class
 
+''' <summary>
+''' A rich text document. What Mono's RichTextBox lacks is done here over what it offers: the
+''' indent of the selection's paragraphs, and RTF that keeps letters beyond Latin-1.
+''' </summary>
 Public Class runRT
     Inherits RichTextBox
     Public ReadOnly Property MyObj As New Props(Me)
+    Private Const Vse = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
     Public ReadOnly Property Props As Props
         Get
             Return MyObj
         End Get
     End Property
+
+    Private Shared Function Pole(ByVal o As Object, ByVal name As String) As Object
+        Return o.GetType.GetField(name, Vse).GetValue(o)
+    End Function
+
+    ''' <summary>
+    ''' Mono's lines of the paragraphs that the selection touches.
+    ''' </summary>
+    Private Function Stroki() As List(Of Object)
+        Dim doc = Pole(Me, "document")
+        Dim metod = Function(name As String, x As Object) doc.GetType.GetMethod(name, Vse).Invoke(doc, {x})
+        Dim first = metod("ParagraphStart", Pole(Pole(doc, "selection_start"), "line"))
+        Dim last = metod("ParagraphEnd", Pole(Pole(doc, "selection_end"), "line"))
+        Return Enumerable.Range(Pole(first, "line_no"), Pole(last, "line_no") - Pole(first, "line_no") + 1).Select(Function(n) metod("GetLine", n)).ToList
+    End Function
+
+    Public Shadows Property SelectionIndent As Integer
+        Get
+            Return Stroki.First.GetType.GetProperty("Indent", Vse).GetValue(Stroki.First)
+        End Get
+        Set(ByVal value As Integer)
+            For Each line In Stroki()
+                line.GetType.GetProperty("Indent", Vse).SetValue(line, value)
+            Next
+            GetType(TextBoxBase).GetMethod("CalculateDocument", Vse).Invoke(Me, Nothing)
+        End Set
+    End Property
+
+    Public Shadows Property Rtf As String
+        Get
+            Return RtfOf(0, TextLength)
+        End Get
+        Set(ByVal value As String)
+            MyBase.Rtf = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' A part of the text as RTF: its fonts, sizes, styles, colours and each paragraph's alignment.
+    ''' </summary>
+    Private Function RtfOf(ByVal start As Integer, ByVal length As Integer) As String
+        Dim fonts As New List(Of String), colors As New List(Of Color)
+        Dim body As New StringBuilder, format = "", paragraph = True
+        Dim selStart = SelectionStart, selLength = SelectionLength
+        For i = start To start + length - 1
+            [Select](i, 1)
+            If paragraph Then body.Append("\pard" & {"\ql", "\qr", "\qc"}(SelectionAlignment)) : format = ""
+            Dim f = SelectionFont
+            If Not fonts.Contains(f.Name) Then fonts.Add(f.Name)
+            If Not colors.Contains(SelectionColor) Then colors.Add(SelectionColor)
+            Dim now = "\f" & fonts.IndexOf(f.Name) & "\fs" & CInt(f.Size * 2) & If(f.Bold, "\b", "\b0") & If(f.Italic, "\i", "\i0") &
+                If(f.Underline, "\ul", "\ulnone") & If(f.Strikeout, "\strike", "\strike0") & "\cf" & (colors.IndexOf(SelectionColor) + 1)
+            If now <> format Then body.Append(now & " ") : format = now
+            Dim c = Text(i)
+            paragraph = c = vbLf
+            If paragraph Then
+                body.Append("\par" & vbCrLf)
+            ElseIf "\{}".Contains(c) Then
+                body.Append("\" & c)
+            Else
+                body.Append(If(AscW(c) > 127, "\u" & CShort(AscW(c) - If(AscW(c) > 32767, 65536, 0)) & "?", c))
+            End If
+        Next
+        [Select](selStart, selLength)
+        Return "{\rtf1\ansi\deff0{\fonttbl" & String.Concat(fonts.Select(Function(n, k) "{\f" & k & " " & n & ";}")) & "}{\colortbl;" &
+            String.Concat(colors.Select(Function(c) "\red" & c.R & "\green" & c.G & "\blue" & c.B & ";")) & "}" & body.ToString & "}"
+    End Function
+
+    Public Shadows Sub Copy()
+        Dim data As New DataObject(DataFormats.UnicodeText, SelectedText)
+        data.SetData(DataFormats.Rtf, RtfOf(SelectionStart, SelectionLength))
+        Clipboard.SetDataObject(data)
+    End Sub
+
+    Public Shadows Sub Cut()
+        Copy()
+        SelectedText = ""
+    End Sub
 End Class
 
 Public Class runMM

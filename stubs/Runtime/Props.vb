@@ -154,9 +154,16 @@ Public Class Props
 #End Region
 
 #Region "Текстовый документ"
+    ''' <summary>
+    ''' A selection of several fonts answers with its first letter's font.
+    ''' </summary>
     Private ReadOnly Property Shrift As Font
         Get
-            Return If(obj.SelectionFont, obj.Font)
+            If obj.SelectionFont IsNot Nothing Then Return obj.SelectionFont
+            Dim start = obj.SelectionStart, length = obj.SelectionLength
+            obj.Select(start, 1)
+            Shrift = obj.SelectionFont
+            obj.Select(start, length)
         End Get
     End Property
 
@@ -238,10 +245,10 @@ Public Class Props
 
     Public Property SelectionIndent As Object
         Get
-            Return obj.SelectionIndent
+            Return CType(obj, runRT).SelectionIndent
         End Get
         Set(ByVal value As Object)
-            obj.SelectionIndent = CInt(ToDouble(value))
+            CType(obj, runRT).SelectionIndent = CInt(ToDouble(value))
         End Set
     End Property
 
@@ -285,7 +292,7 @@ Public Class Props
     ''' A .txt name is written as plain text, any other as RTF.
     ''' </summary>
     Public Sub SaveFile(ByVal file As String)
-        IO.File.WriteAllText(file, If(LCase(Path.GetExtension(file)) = ".txt", obj.Text, obj.Rtf))
+        IO.File.WriteAllText(file, If(LCase(Path.GetExtension(file)) = ".txt", obj.Text, CType(obj, runRT).Rtf))
     End Sub
 
     Public Sub Undo()
@@ -297,11 +304,11 @@ Public Class Props
     End Sub
 
     Public Sub Copy()
-        obj.Copy()
+        CType(obj, runRT).Copy()
     End Sub
 
     Public Sub Cut()
-        obj.Cut()
+        CType(obj, runRT).Cut()
     End Sub
 
     Public Sub Paste()
