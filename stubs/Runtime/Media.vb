@@ -78,7 +78,10 @@ Public Class runMd
         Chasy.Reset()
     End Sub
 
-    Public Sub Стопвидео()
+    ''' <summary>
+    ''' Named in lower case: Mono's late binding finds a Cyrillic name only so.
+    ''' </summary>
+    Public Sub стопвидео()
         Chasy.Reset()
         Nachalo = 0
     End Sub

@@ -7,6 +7,7 @@ Public Class Props
     Public CancelClose As String = "Нет"
     Public IntervalCount As Integer
     Private ImageFile As String = ""
+    Private Sostoyanie As String = "нормальный"
 
     Public Sub New(ByVal obj As Object)
         Me.obj = obj
@@ -123,12 +124,18 @@ Public Class Props
         End Set
     End Property
 
+    ''' <summary>
+    ''' Mono reads a maximised window back as normal, so a window set maximised stays so until the
+    ''' window is seen minimised or another state is set.
+    ''' </summary>
     Public Property WindowState As String
         Get
+            If obj.WindowState = FormWindowState.Normal AndAlso Sostoyanie = "развернуто" Then Return Sostoyanie
             Return {"нормальный", "свернуто", "развернуто"}(obj.WindowState)
         End Get
         Set(ByVal value As String)
-            obj.WindowState = Array.IndexOf({"нормальный", "свернуто", "развернуто"}, LCase(value))
+            Sostoyanie = LCase(value)
+            obj.WindowState = Array.IndexOf({"нормальный", "свернуто", "развернуто"}, Sostoyanie)
         End Set
     End Property
 
