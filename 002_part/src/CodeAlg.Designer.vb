@@ -55,7 +55,7 @@ Partial Module CodeAlg
         Окно10ПанельЮВ0.BackColor = Color.Orange
         Окно10ПанельЮВ0.Cursor = Cursors.SizeNWSE
         Окно10ПанельЮВ0.BringToFront()
-        Окно10Панель_20.BackColor = Color.Black
+        Окно10Панель_20.BackColor = Color.DarkSlateGray
         Окно10Надпись10.Text = "Медиаплеер"
         Окно10Надпись10.BackColor = Color.SteelBlue
         Окно10Надпись10.ForeColor = Color.White
@@ -68,6 +68,7 @@ Partial Module CodeAlg
         Окно10КнопкаГромче0.Text = "Громче"
         Окно10НадписьДорожка0.BackColor = Color.Silver
         Окно10НадписьБегунок0.BackColor = Color.Orange
+        Окно10НадписьБегунок0.BringToFront()
         Окно10НадписьВремя0.Text = "0:00"
         Окно10НадписьВремя0.ForeColor = Color.White
         Окно10Панель_инструментов10.Dock = DockStyle.None

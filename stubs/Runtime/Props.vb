@@ -8,6 +8,7 @@ Public Class Props
     Public IntervalCount As Integer
     Private ImageFile As String = ""
     Private Sostoyanie As String = "нормальный"
+    Private Mesto As Rectangle
 
     Public Sub New(ByVal obj As Object)
         Me.obj = obj
@@ -125,17 +126,31 @@ Public Class Props
     End Property
 
     ''' <summary>
-    ''' Mono reads a maximised window back as normal, so a window set maximised stays so until the
-    ''' window is seen minimised or another state is set.
+    ''' Mono neither reads a maximised window back nor restores it, so a window is maximised here
+    ''' over the screen's working area and put back in its place. X11 minimises a window a little
+    ''' later, so a minimise waits for it (at most 0,5 s) before the handler goes on.
     ''' </summary>
     Public Property WindowState As String
         Get
-            If obj.WindowState = FormWindowState.Normal AndAlso Sostoyanie = "развернуто" Then Return Sostoyanie
-            Return {"нормальный", "свернуто", "развернуто"}(obj.WindowState)
+            Return If(obj.WindowState = FormWindowState.Minimized, "свернуто", Sostoyanie)
         End Get
         Set(ByVal value As String)
+            If LCase(value) = "свернуто" Then
+                obj.WindowState = FormWindowState.Minimized
+                Dim clock = Stopwatch.StartNew
+                Do While obj.WindowState <> FormWindowState.Minimized AndAlso clock.ElapsedMilliseconds < 500
+                    Application.DoEvents()
+                Loop
+                Return
+            End If
+            obj.WindowState = FormWindowState.Normal
+            If LCase(value) = "развернуто" Then
+                If Sostoyanie <> "развернуто" Then Mesto = obj.Bounds
+                obj.Bounds = Screen.FromControl(obj).WorkingArea
+            ElseIf Sostoyanie = "развернуто" Then
+                obj.Bounds = Mesto
+            End If
             Sostoyanie = LCase(value)
-            obj.WindowState = Array.IndexOf({"нормальный", "свернуто", "развернуто"}, Sostoyanie)
         End Set
     End Property
 
@@ -162,11 +177,11 @@ Public Class Props
 
 #Region "Текстовый документ"
     ''' <summary>
-    ''' A selection of several fonts answers with its first letter's font.
+    ''' The selection's first letter's font. Mono answers a selection made with the mouse, or one
+    ''' of several fonts, otherwise.
     ''' </summary>
     Private ReadOnly Property Shrift As Font
         Get
-            If obj.SelectionFont IsNot Nothing Then Return obj.SelectionFont
             Dim start = obj.SelectionStart, length = obj.SelectionLength
             obj.Select(start, 1)
             Shrift = obj.SelectionFont
