@@ -51,19 +51,22 @@ Public Module Программа
 
     ''' <summary>
     ''' The next dialog that opens is answered by its button кнопка, after текст is typed into its
-    ''' box for a file's name, as a user would. Gives the dialog's title once it is answered.
+    ''' box for a file's name, as a user would; a dialog with no such button is closed. прежде sees
+    ''' the dialog first. Gives the dialog's title once it is answered.
     ''' </summary>
-    Public Function Ответить(ByVal кнопка As String, Optional ByVal текст As String = Nothing) As Runtime.CompilerServices.StrongBox(Of String)
+    Public Function Ответить(ByVal кнопка As String, Optional ByVal текст As String = Nothing, Optional ByVal прежде As Action(Of Form) = Nothing) As Runtime.CompilerServices.StrongBox(Of String)
         Dim заголовок As New Runtime.CompilerServices.StrongBox(Of String)
         Dim окна = Выполнить(Function() Application.OpenForms.Cast(Of Form).ToList)
         Dim часы = Выполнить(Function() New System.Windows.Forms.Timer With {.Interval = 100})
         AddHandler часы.Tick, Sub()
-                                  Dim окно = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) Not окна.Contains(f) AndAlso f.Visible)
+                                  Dim окно = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) Not окна.Contains(f) AndAlso f.Visible AndAlso f.Modal)
                                   If окно Is Nothing Then Return
                                   часы.Stop()
                                   заголовок.Value = окно.Text
                                   If текст IsNot Nothing Then Найти(Of ComboBox)(окно, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).First.Text = текст
-                                  Найти(Of Button)(окно, Function(b) b.Text = кнопка).First.PerformClick()
+                                  If прежде IsNot Nothing Then прежде(окно)
+                                  Dim ответ = Найти(Of Button)(окно, Function(b) b.Text = кнопка).FirstOrDefault
+                                  If ответ Is Nothing Then окно.Close() Else ответ.PerformClick()
                               End Sub
         Выполнить(AddressOf часы.Start)
         Return заголовок

@@ -98,6 +98,26 @@ Public Class WordTests
     End Sub
 
     <Fact>
+    Public Sub Печать_и_Просмотр_дают_те_же_страницы()
+        Dim pdf = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim было = If(Directory.Exists(pdf), Directory.GetFiles(pdf).Length, 0)
+        Dim страниц = 0
+        Выполнить(Sub() Документ.Text = String.Join(vbLf, Enumerable.Range(1, 40).Select(Function(i) "Строка " & i & String.Concat(Enumerable.Repeat(" слово", 60)))))
+        Ответить("Close", прежде:=Sub(окно)
+                                      CType(окно, PrintPreviewDialog).PrintPreviewControl.StartPage = 1000
+                                      страниц = CType(окно, PrintPreviewDialog).PrintPreviewControl.StartPage + 1
+                                  End Sub)
+        Нажать(Окно10МенюФайлПросмотр0)
+        Assert.InRange(страниц, 3, 30)
+        Ответить("OK")
+        Нажать(Окно10МенюФайлПечать0)
+        Assert.True(Threading.SpinWait.SpinUntil(Function() Directory.Exists(pdf) AndAlso Directory.GetFiles(pdf).Length > было, 30000))
+        Threading.Thread.Sleep(1000)
+        Dim файл = New DirectoryInfo(pdf).GetFiles.OrderBy(Function(f) f.LastWriteTime).Last
+        Assert.Contains("/Count " & страниц, File.ReadAllText(файл.FullName))
+    End Sub
+
+    <Fact>
     Public Sub Выход_и_закрытие_Окно1_завершают_программу()
         Assert.True(Закончилась("Окно1.МенюФайлВыход Click"))
         Assert.True(Закончилась("Закрыть"))
