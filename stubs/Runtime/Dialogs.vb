@@ -6,12 +6,7 @@ Imports System.Text.RegularExpressions
 Public MustInherit Class runDialog
     Public WasCancel As String = "Да"
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Object
-        Get
-            Return Me
-        End Get
-    End Property
+    Public ReadOnly Property Props As Object = Me
 
     Protected Function Pokazat(ByVal d As CommonDialog) As Boolean
         WasCancel = If(d.ShowDialog() = DialogResult.OK, "Нет", "Да")

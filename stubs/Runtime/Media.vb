@@ -15,11 +15,7 @@ Public Class runMd
         BackColor = Color.Black
     End Sub
 
-    Public ReadOnly Property Props As runMd
-        Get
-            Return Me
-        End Get
-    End Property
+    Public ReadOnly Property Props As runMd = Me
 
     Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
         MyBase.OnHandleCreated(e)

@@ -11,12 +11,7 @@ Public Class runF
     Inherits Form
     Public Shadows Event Created As EventHandler
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 
     Protected Overrides Sub OnShown(ByVal e As EventArgs)
         MyBase.OnShown(e)
@@ -31,13 +26,8 @@ End Class
 Public Class runRT
     Inherits RichTextBox
     Public ReadOnly Property MyObj As New Props(Me)
+    Public ReadOnly Property Props As Props = MyObj
     Private Const Vse = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
 
     Private Shared Function Pole(ByVal o As Object, ByVal name As String) As Object
         Return o.GetType.GetField(name, Vse).GetValue(o)
@@ -121,27 +111,17 @@ End Class
 Public Class runMM
     Inherits MenuStrip
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 End Class
 
 Public Class runTPl
     Inherits ToolStrip
     Public ReadOnly Property MyObj As New Props(Me)
+    Public ReadOnly Property Props As Props = MyObj
 
     Public Sub New()
         MyBase.New()
     End Sub
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
 End Class
 
 ''' <summary>
@@ -150,78 +130,43 @@ End Class
 Public Class runMMs
     Inherits ToolStripMenuItem
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 End Class
 
 Public Class runB
     Inherits Button
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 End Class
 
 Public Class runLb
     Inherits Label
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 End Class
 
 Public Class runP
     Inherits Panel
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 End Class
 
 Public Class runPb
     Inherits PictureBox
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 End Class
 
 Public Class runTB
     Inherits TextBox
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 End Class
 
 Public Class runTm
     Inherits Timer
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
+    Public ReadOnly Property Props As Props = MyObj
 End Class
 
 ''' <summary>
@@ -230,14 +175,9 @@ End Class
 Public Class runTl
     Inherits DataGridView
     Public ReadOnly Property MyObj As New Props(Me)
+    Public ReadOnly Property Props As Props = MyObj
     Public TextRows As String = ""
     Private Shared ReadOnly Yacheika As New Regex("\G\s*([,|])\s*""(.*?)""(?=\s*(?:[,|]|$))", RegexOptions.Singleline)
-
-    Public ReadOnly Property Props As Props
-        Get
-            Return MyObj
-        End Get
-    End Property
 
     Public Sub SetRows(ByVal value As String)
         If Not value.StartsWith(TextRows) OrElse TextRows = "" Then
@@ -263,10 +203,5 @@ End Class
 Public Class runM
     Public Value As Object = ""
     Public ReadOnly Property MyObj As New Props(Me)
-
-    Public ReadOnly Property Props As runM
-        Get
-            Return Me
-        End Get
-    End Property
+    Public ReadOnly Property Props As runM = Me
 End Class

@@ -16,11 +16,7 @@ Public Class PoleznieObj
         If name = "_Система" Then Application.AddMessageFilter(Me)
     End Sub
 
-    Public ReadOnly Property Props As PoleznieObj
-        Get
-            Return Me
-        End Get
-    End Property
+    Public ReadOnly Property Props As PoleznieObj = Me
 
     Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         If m.Msg = &H100 Then

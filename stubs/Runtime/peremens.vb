@@ -120,11 +120,7 @@ Public Class ObjArray
         Me.Elements = elements
     End Sub
 
-    Public ReadOnly Property Props As ObjArray
-        Get
-            Return Me
-        End Get
-    End Property
+    Public ReadOnly Property Props As ObjArray = Me
 
     Public WriteOnly Property Visible As String
         Set(ByVal value As String)
