@@ -10,6 +10,7 @@ Public Class runMd
     Private File As String = ""
     Private Nachalo As Double
     Private ReadOnly Chasy As New Stopwatch
+    Private Sozdan As Boolean
 
     Public Sub New()
         BackColor = Color.Black
@@ -17,9 +18,13 @@ Public Class runMd
 
     Public ReadOnly Property Props As runMd = Me
 
+    ''' <summary>
+    ''' Created is raised once, when the player first appears on screen.
+    ''' </summary>
     Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
         MyBase.OnHandleCreated(e)
-        RaiseEvent Created(Me, e)
+        If Not Sozdan Then RaiseEvent Created(Me, e)
+        Sozdan = True
     End Sub
 
     ''' <summary>
