@@ -104,8 +104,13 @@ Public Class WordTests
         Dim страниц = 0
         Выполнить(Sub() Документ.Text = String.Join(vbLf, Enumerable.Range(1, 40).Select(Function(i) "Строка " & i & String.Concat(Enumerable.Repeat(" слово", 60)))))
         Ответить("Close", прежде:=Sub(окно)
-                                      CType(окно, PrintPreviewDialog).PrintPreviewControl.StartPage = 1000
-                                      страниц = CType(окно, PrintPreviewDialog).PrintPreviewControl.StartPage + 1
+                                      Dim просмотр = CType(окно, PrintPreviewDialog).PrintPreviewControl
+                                      Threading.SpinWait.SpinUntil(Function()
+                                                                       Application.DoEvents()
+                                                                       просмотр.StartPage = 1000
+                                                                       Return просмотр.StartPage < 1000
+                                                                   End Function, 10000)
+                                      страниц = просмотр.StartPage + 1
                                   End Sub)
         Нажать(Окно10МенюФайлПросмотр0)
         Assert.InRange(страниц, 3, 30)

@@ -178,6 +178,23 @@ Public Class runTl
     Public ReadOnly Property Props As Props = MyObj
     Public TextRows As String = ""
     Private Shared ReadOnly Yacheika As New Regex("\G\s*([,|])\s*""(.*?)""(?=\s*(?:[,|]|$))", RegexOptions.Singleline)
+    Private ReadOnly Kraska As Stopwatch = Stopwatch.StartNew
+    Private WithEvents Pozzhe As New Timer With {.Interval = 200}
+
+    ''' <summary>
+    ''' While rows keep coming, the table is painted at most five times a second, and once more
+    ''' when they stop: a listing of thousands of rows would otherwise spend its time painting.
+    ''' </summary>
+    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        If Pozzhe.Enabled AndAlso Kraska.ElapsedMilliseconds < 200 Then Return
+        Kraska.Restart()
+        MyBase.OnPaint(e)
+    End Sub
+
+    Private Sub Pozzhe_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Pozzhe.Tick
+        Pozzhe.Stop()
+        Invalidate()
+    End Sub
 
     Public Sub SetRows(ByVal value As String)
         If Not value.StartsWith(TextRows) OrElse TextRows = "" Then
@@ -194,6 +211,8 @@ Public Class runTl
         Next
         If cells.Count > 0 Then Rows.Add(cells.ToArray)
         TextRows = value
+        Pozzhe.Stop()
+        Pozzhe.Start()
     End Sub
 End Class
 
