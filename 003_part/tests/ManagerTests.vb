@@ -69,6 +69,9 @@ Public Class ManagerTests
     <Fact>
     Public Sub Вверх_и_Обновить()
         Открыть(Папка & "\б\")
+        Выполнить(Sub() Поднять(Окно10Таблица10, "CellDoubleClick", New DataGridViewCellEventArgs(0, 0)))
+        Assert.Equal(Папка & "\б\в", Окно10Текст10.Text)
+        Нажать(Окно10ИнструментВверх0)
         Assert.Contains("""б"" | ""< Папка >""", Нажать(Окно10ИнструментВверх0))
         File.WriteAllText(Path.Combine(Папка, "г.txt"), "")
         Assert.Contains("""г"" | "".txt""", Нажать(Окно10ИнструментОбновить0))
