@@ -162,10 +162,6 @@ Public Class Props
         obj.Show()
     End Sub
 
-    Public Sub Refresh()
-        obj.Refresh()
-    End Sub
-
     Public Sub Start()
         obj.Start()
     End Sub
