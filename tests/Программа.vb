@@ -77,6 +77,21 @@ Public Module Программа
     End Function
 
     ''' <summary>
+    ''' Puts a fake system opener (xdg-open) in папка, first on PATH. Gives what it was handed,
+    ''' once it has been (at most 10 s later).
+    ''' </summary>
+    Public Function Открыватель(ByVal папка As String) As Func(Of String)
+        Dim журнал = Path.Combine(папка, "открыто"), скрипт = Path.Combine(папка, "xdg-open")
+        File.WriteAllText(скрипт, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & журнал & """" & vbLf)
+        Process.Start("chmod", "+x """ & скрипт & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", папка & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return Function()
+                   Threading.SpinWait.SpinUntil(Function() File.Exists(журнал) AndAlso File.ReadAllText(журнал).EndsWith(vbLf), 10000)
+                   Return If(File.Exists(журнал), File.ReadAllText(журнал), "")
+               End Function
+    End Function
+
+    ''' <summary>
     ''' Raises an object's event as the user's action would (MouseDown, Click, DoubleClick…).
     ''' </summary>
     Public Sub Поднять(ByVal объект As Object, ByVal событие As String, Optional ByVal e As EventArgs = Nothing)
@@ -101,12 +116,14 @@ Public Module Программа
     End Sub
 
     ''' <summary>
-    ''' Runs the test program as its own process and tells whether it ended by itself.
+    ''' Runs the test program as its own process and tells whether it ended by itself, cleanly:
+    ''' with exit code 0 and nothing on stderr.
     ''' </summary>
     Public Function Закончилась(ByVal args As String) As Boolean
-        Dim p = Process.Start(New ProcessStartInfo("mono", """" & Reflection.Assembly.GetExecutingAssembly.Location & """ " & args) With {.UseShellExecute = False})
+        Dim p = Process.Start(New ProcessStartInfo("mono", """" & New Uri(Reflection.Assembly.GetExecutingAssembly.CodeBase).LocalPath & """ " & args) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim ошибки = p.StandardError.ReadToEndAsync
         Dim конец = p.WaitForExit(30000)
         If Not конец Then p.Kill()
-        Return конец
+        Return конец AndAlso p.ExitCode = 0 AndAlso ошибки.Result = ""
     End Function
 End Module

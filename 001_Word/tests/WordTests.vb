@@ -252,10 +252,9 @@ Public Class WordTests
     Public Sub Ввод_отмечает_изменение_а_ссылка_уходит_системе()
         Выполнить(Sub() Документ.SelectedText = "x")
         Assert.Equal("Да", Окно10ПамятьФайлИзменяли0.Value)
-        Dim ссылка = Path.Combine(Папка, "ссылка.sh")
-        File.WriteAllText(ссылка, "#!/bin/sh" & vbLf & "touch """ & Папка & "/открыта""" & vbLf)
-        Process.Start("chmod", "+x """ & ссылка & """").WaitForExit()
-        Выполнить(Sub() Поднять(Документ, "LinkClicked", New LinkClickedEventArgs(ссылка)))
-        Assert.True(Threading.SpinWait.SpinUntil(Function() File.Exists(Path.Combine(Папка, "открыта")), 10000))
+        Dim открыто = Открыватель(Папка)
+        Выполнить(Sub() Поднять(Документ, "LinkClicked", New LinkClickedEventArgs("http://example.com/x")))
+        Assert.Equal("http://example.com/x" & vbLf, открыто())
+        Assert.True(Окно10Окно10.Visible)
     End Sub
 End Class

@@ -87,6 +87,7 @@ Public Class PlayerTests
         Мышь(Окно10КнопкаРазвернуть0, "MouseDown")
         Assert.Equal("нормальный", Окно10Окно10.Props.WindowState)
         Assert.True(Закончилась("Окно1.КнопкаВыход MouseDown"))
+        Assert.True(Закончилась("Закрыть"))
     End Sub
 
     <Fact>

@@ -117,13 +117,12 @@ Public Class ManagerTests
 
     <Fact>
     Public Sub Двойной_клик_открывает_папку_файл_или_сообщает()
-        Dim запуск = Path.Combine(Папка, "запуск.sh")
-        File.WriteAllText(запуск, "#!/bin/sh" & vbLf & "touch """ & Папка & "/запущен""" & vbLf)
-        Process.Start("chmod", "+x """ & запуск & """").WaitForExit()
+        Dim открыто = Открыватель(Цель)
+        File.WriteAllText(Path.Combine(Папка, "таблица.csv"), "")
         Открыть(Папка)
         Dim дважды = Sub(строка As Integer) Выполнить(Sub() Поднять(Окно10Таблица10, "CellDoubleClick", New DataGridViewCellEventArgs(0, строка)))
         дважды(2)
-        Assert.True(Threading.SpinWait.SpinUntil(Function() File.Exists(Path.Combine(Папка, "запущен")), 10000))
+        Assert.Equal(Path.Combine(Папка, "таблица.csv") & vbLf, открыто())
         File.Delete(Path.Combine(Папка, "а.txt"))
         Dim сообщение = Ответить("OK")
         дважды(1)

@@ -17,6 +17,22 @@ Public Class runF
         MyBase.OnShown(e)
         RaiseEvent Created(Me, e)
     End Sub
+
+    Private Shared Zakryvaetsya As Boolean
+
+    ''' <summary>
+    ''' FormClosing is raised once at a time: Mono's Application.Exit raises it on every window,
+    ''' also on those whose handler is running and called it, with no guard against re-entry.
+    ''' </summary>
+    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        If Zakryvaetsya Then Return
+        Zakryvaetsya = True
+        Try
+            MyBase.OnFormClosing(e)
+        Finally
+            Zakryvaetsya = False
+        End Try
+    End Sub
 End Class
 
 ''' <summary>

@@ -43,7 +43,7 @@ Public Class PoleznieObj
 
 #Region "_Система"
     Public Sub Run(ByVal file As String, ByVal arguments As String)
-        Process.Start(New ProcessStartInfo(file, arguments) With {.UseShellExecute = True})
+        Otkryt(Put(file), arguments)
     End Sub
 #End Region
 

@@ -295,7 +295,7 @@ Public Class Props
     End Property
 
     Public Sub GoInternetLink(ByVal link As String)
-        Process.Start(link)
+        Otkryt(link)
     End Sub
 
     ''' <summary>

@@ -45,6 +45,18 @@ Public Module peremens
     Public Function GetObjFromUniqName(ByVal name As String) As Object
         Return RunProj.GetObjFromUniqName(name)
     End Function
+
+    ''' <summary>
+    ''' Starts a file or opens a link. Where Mono's own start fails (on a link, or on a file that
+    ''' is not executable), the system's opener, xdg-open, is given it.
+    ''' </summary>
+    Friend Sub Otkryt(ByVal file As String, Optional ByVal arguments As String = "")
+        Try
+            Process.Start(New ProcessStartInfo(file, arguments) With {.UseShellExecute = True})
+        Catch ex As ComponentModel.Win32Exception
+            Process.Start(New ProcessStartInfo("xdg-open", """" & file & """") With {.UseShellExecute = False})
+        End Try
+    End Sub
 End Module
 
 Public Class Proekt
