@@ -47,6 +47,7 @@ Public Class ManagerTests
     Public Sub Перейти_показывает_папки_затем_файлы()
         Assert.Equal(", ""б"" | ""< Папка >"" | ""0"", ""а"" | "".txt"" | ""2 Кб""", Открыть(Папка))
         Assert.Equal("", Открыть(Path.Combine(Папка, "б", "в")))
+        Assert.Equal("", Открыть(Папка & "\нет"))
         Открыть("")
         Assert.Equal(", ""в"" | ""< Папка >"" | ""0""", Выполнить(Function()
                                                               Окно10Текст10.Text = Папка & "\б"
@@ -77,16 +78,22 @@ Public Class ManagerTests
         Assert.Contains("""г"" | "".txt""", Нажать(Окно10ИнструментОбновить0))
         Открыть("/")
         Assert.StartsWith(", ""/"" | ""< Диск >""", Нажать(Окно10ИнструментВверх0))
+        Assert.StartsWith(", ""/"" | ""< Диск >""", Нажать(Окно10ИнструментВверх0))
     End Sub
 
     <Fact>
-    Public Sub Стоп_прерывает_список()
-        Assert.DoesNotContain(".txt", Выполнить(Function()
-                                                              Окно10Текст10.Text = Папка
-                                                              Окно10Окно10.BeginInvoke(Sub() Окно10ИнструментСтоп0.PerformClick())
-                                                              Окно10КнопкаПерейти0.PerformClick()
-                                                              Return Окно10Таблица10.Props.Rows
-                                                          End Function))
+    Public Sub Стоп_прерывает_список_папок_и_файлов()
+        For i = 1 To 2000
+            File.WriteAllText(Path.Combine(Цель, i & ".txt"), "")
+        Next
+        For Each где In {Папка, Цель}
+            Assert.DoesNotContain(".txt", Выполнить(Function()
+                                                        Окно10Текст10.Text = где
+                                                        Окно10Окно10.BeginInvoke(Sub() Окно10ИнструментСтоп0.PerformClick())
+                                                        Окно10КнопкаПерейти0.PerformClick()
+                                                        Return Окно10Таблица10.Props.Rows
+                                                    End Function))
+        Next
     End Sub
 
     <Fact>

@@ -86,18 +86,24 @@ Public Class PoleznieObj
         Return String.Join(";", Environment.GetLogicalDrives)
     End Function
 
+    ''' <summary>
+    ''' A folder that isn't there holds nothing: "".
+    ''' </summary>
     Public Function Getpaths(ByVal folder As String) As String
+        If Not Directory.Exists(Put(folder)) Then Return ""
         Return String.Join(";", Directory.GetDirectories(Put(folder)).OrderBy(Function(p) p))
     End Function
 
     Public Function Getfiles(ByVal folder As String) As String
+        If Not Directory.Exists(Put(folder)) Then Return ""
         Return String.Join(";", Directory.GetFiles(Put(folder)).OrderBy(Function(p) p))
     End Function
 
     ''' <summary>
-    ''' The folder above; "" above a root.
+    ''' The folder above; "" above a root, and above "" (the drives).
     ''' </summary>
     Public Function Getparent(ByVal path As String) As String
+        If path = "" Then Return ""
         Dim parent = New DirectoryInfo(Put(path)).Parent
         Return If(parent Is Nothing, "", parent.FullName)
     End Function
@@ -114,7 +120,11 @@ Public Class PoleznieObj
         Return IO.Path.GetExtension(Put(path))
     End Function
 
+    ''' <summary>
+    ''' 0 for a path that is no file.
+    ''' </summary>
     Public Function Getfilesize(ByVal path As String) As Long
+        If Not File.Exists(Put(path)) Then Return 0
         Return New FileInfo(Put(path)).Length
     End Function
 
@@ -127,9 +137,17 @@ Public Class PoleznieObj
     End Function
 
     ''' <summary>
+    ''' A drive (a path that is its own root) is neither copied nor deleted, as on Windows.
+    ''' </summary>
+    Private Shared Function Disk(ByVal path As String) As Boolean
+        Return IO.Path.GetPathRoot(Put(path)) = Put(path)
+    End Function
+
+    ''' <summary>
     ''' Copies a file, or a folder with all it holds.
     ''' </summary>
     Public Sub Copy(ByVal source As String, ByVal target As String)
+        If Disk(source) Then Return
         If Directory.Exists(Put(source)) Then
             FileIO.FileSystem.CopyDirectory(Put(source), Put(target))
         Else
@@ -138,6 +156,7 @@ Public Class PoleznieObj
     End Sub
 
     Public Sub Delete(ByVal path As String)
+        If Disk(path) Then Return
         If Directory.Exists(Put(path)) Then Directory.Delete(Put(path), True) Else File.Delete(Put(path))
     End Sub
 #End Region
