@@ -133,4 +133,22 @@ Public Class PlayerTests
         Мышь(Окно10НадписьБегунок0, "MouseUp")
         Assert.True(Окно10Секундомер10.Enabled)
     End Sub
+
+    <Fact>
+    Public Sub Enter_в_диалоге_не_держится_а_текст_длится_0()
+        Dim текст = Path.Combine(Path.GetTempPath, "не медиа.txt")
+        File.WriteAllText(текст, "текст")
+        Dim клавиша = Function(окно As Control) As String
+                          Dim m = Message.Create(окно.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+                          CType(_Полезные_объекты0_Система0, IMessageFilter).PreFilterMessage(m)
+                          Dim нажата = _Полезные_объекты0_Система0.Keyboardkey
+                          _Полезные_объекты0_Система0.Keyboardkey = ""
+                          Return нажата
+                      End Function
+        Dim вДиалоге = ""
+        Ответить("Open", текст, прежде:=Sub(окно) вДиалоге = клавиша(окно))
+        Мышь(Окно10КнопкаФайл0, "MouseDown")
+        Assert.Equal({"", текст, "0"}, {вДиалоге, Медиа.Filenameplayed, CStr(Медиа.TotalPosition)})
+        Assert.Equal("return", Выполнить(Function() клавиша(Окно10Окно10)))
+    End Sub
 End Class

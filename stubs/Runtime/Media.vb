@@ -28,7 +28,8 @@ Public Class runMd
     End Sub
 
     ''' <summary>
-    ''' A new file is loaded stopped at its start.
+    ''' A new file is loaded stopped at its start. A file that is no media is played as one of
+    ''' length 0, as a renderer plays nothing from it.
     ''' </summary>
     Public Property Filenameplayed As String
         Get
@@ -37,9 +38,14 @@ Public Class runMd
         Set(ByVal value As String)
             Стопвидео()
             File = value
-            Using tags = TagLib.File.Create(value)
-                TotalPosition = Math.Round(tags.Properties.Duration.TotalMilliseconds)
-            End Using
+            TotalPosition = 0
+            Try
+                Using tags = TagLib.File.Create(value)
+                    TotalPosition = Math.Round(tags.Properties.Duration.TotalMilliseconds)
+                End Using
+            Catch ex As TagLib.UnsupportedFormatException
+            Catch ex As TagLib.CorruptFileException
+            End Try
         End Set
     End Property
 

@@ -6,7 +6,8 @@ Public Class PoleznieObj
     Public WasYes As String = "Нет"
     Public WasCancel As String = "Нет"
     ''' <summary>
-    ''' The key held down in the program's windows at the moment, "" when none.
+    ''' The key held down in the program's windows at the moment, "" when none. A key pressed in
+    ''' a dialog (not on a runF) changes nothing; any key's release clears it.
     ''' </summary>
     Public Keyboardkey As String = ""
     Public ReadOnly Property MyObj As New Props(Me)
@@ -19,7 +20,7 @@ Public Class PoleznieObj
     Public ReadOnly Property Props As PoleznieObj = Me
 
     Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
-        If m.Msg = &H100 Then
+        If m.Msg = &H100 AndAlso TypeOf Control.FromHandle(m.HWnd)?.FindForm Is runF Then
             Dim key = CType(m.WParam.ToInt32, Keys)
             Keyboardkey = If(key = Keys.Enter, "return", LCase(key.ToString))
         ElseIf m.Msg = &H101 Then
