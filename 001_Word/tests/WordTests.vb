@@ -97,29 +97,43 @@ Public Class WordTests
         Assert.StartsWith("{\rtf", File.ReadAllText(rtf))
     End Sub
 
+    ''' <summary>
+    ''' The rows where each line of text on a page begins.
+    ''' </summary>
+    Private Shared Function Строки(ByVal страница As Image) As Integer()
+        Dim b = New Bitmap(страница).LockBits(New Rectangle(Point.Empty, страница.Size), Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format32bppArgb)
+        Dim точки(b.Stride * b.Height - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(b.Scan0, точки, 0, точки.Length)
+        Dim тёмные = Enumerable.Range(0, b.Height).Select(Function(y) Enumerable.Range(0, b.Width).Any(Function(x) точки(y * b.Stride + x * 4 + 3) > 128 AndAlso точки(y * b.Stride + x * 4 + 1) < 128)).ToList
+        Return Enumerable.Range(1, b.Height - 1).Where(Function(y) тёмные(y) AndAlso Not тёмные(y - 1)).ToArray
+    End Function
+
     <Fact>
-    Public Sub Печать_и_Просмотр_дают_те_же_страницы()
+    Public Sub Печать_даёт_страницы_Просмотра()
         Dim pdf = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim было = If(Directory.Exists(pdf), Directory.GetFiles(pdf).Length, 0)
-        Dim страниц = 0
-        Выполнить(Sub() Документ.Text = String.Join(vbLf, Enumerable.Range(1, 40).Select(Function(i) "Строка " & i & String.Concat(Enumerable.Repeat(" слово", 60)))))
+        Dim просмотр As New List(Of Integer())
+        Выполнить(Sub() Документ.Text = String.Join(vbLf, Enumerable.Range(1, 130).Select(Function(i) "СТРОКА " & i & String.Concat(Enumerable.Repeat(" СЛОВО", i Mod 40)))))
         Ответить("Close", прежде:=Sub(окно)
-                                      Dim просмотр = CType(окно, PrintPreviewDialog).PrintPreviewControl
+                                      Dim страницы = GetType(PrintPreviewControl).GetField("page_infos", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                      Dim управление = CType(окно, PrintPreviewDialog).PrintPreviewControl
                                       Threading.SpinWait.SpinUntil(Function()
                                                                        Application.DoEvents()
-                                                                       просмотр.StartPage = 1000
-                                                                       Return просмотр.StartPage < 1000
+                                                                       Return страницы.GetValue(управление) IsNot Nothing
                                                                    End Function, 10000)
-                                      страниц = просмотр.StartPage + 1
+                                      просмотр.AddRange(CType(страницы.GetValue(управление), Printing.PreviewPageInfo()).Select(Function(с) Строки(с.Image)))
                                   End Sub)
         Нажать(Окно10МенюФайлПросмотр0)
-        Assert.InRange(страниц, 3, 30)
         Ответить("OK")
         Нажать(Окно10МенюФайлПечать0)
         Assert.True(Threading.SpinWait.SpinUntil(Function() Directory.Exists(pdf) AndAlso Directory.GetFiles(pdf).Length > было, 30000))
         Threading.Thread.Sleep(1000)
         Dim файл = New DirectoryInfo(pdf).GetFiles.OrderBy(Function(f) f.LastWriteTime).Last
-        Assert.Contains("/Count " & страниц, File.ReadAllText(файл.FullName))
+        Process.Start("pdftoppm", "-r 100 -png """ & файл.FullName & """ """ & Папка & "/с""").WaitForExit()
+        Dim печать = Directory.GetFiles(Папка, "с*.png").OrderBy(Function(f) f).Select(Function(f) Строки(Image.FromFile(f))).ToList
+        Assert.InRange(просмотр.Count, 3, 30)
+        Assert.Equal(просмотр.Select(Function(с) с.Length), печать.Select(Function(с) с.Length))
+        Assert.All(просмотр.Zip(печать, Function(п, н) п.Zip(н, Function(a, b) Math.Abs(a - b)).Max), Sub(разница) Assert.InRange(разница, 0, 3))
     End Sub
 
     <Fact>
@@ -180,6 +194,10 @@ Public Class WordTests
 
         Нажать(Окно10ИнструментЦветВыделения0)
         Assert.Equal(Color.Yellow.ToArgb, Выполнить(Function() Документ.SelectionBackColor.ToArgb))
+        Assert.NotEqual(Color.Yellow.ToArgb, Выполнить(Function()
+                                                           Документ.Select(4, 3)
+                                                           Return Документ.SelectionBackColor.ToArgb
+                                                       End Function))
         Выполнить(Sub() Документ.SelectionBackColor = Color.Lime)
         Ответить("OK")
         Нажать(Окно10ИнструментЦветВыделения20)
@@ -209,15 +227,22 @@ Public Class WordTests
     End Sub
 
     <Fact>
-    Public Sub Жирный_курсив_подчёркнутый_переключаются()
-        Нажать(Окно10ИнструментЖирный0)
-        Нажать(Окно10ИнструментКурсив0)
-        Нажать(Окно10ИнструментПодчеркнутый0)
-        Assert.Equal(FontStyle.Bold Or FontStyle.Italic Or FontStyle.Underline, Шрифт.Style)
-        Нажать(Окно10ИнструментЖирный0)
-        Нажать(Окно10ИнструментКурсив0)
-        Нажать(Окно10ИнструментПодчеркнутый0)
-        Assert.Equal(FontStyle.Regular, Шрифт.Style)
+    Public Sub Жирный_курсив_подчёркнутый_переключаются_у_каждой_буквы()
+        Dim буквы = Function() Выполнить(Function() {1, 5}.Select(Function(i)
+                                                                      Документ.Select(i, 1)
+                                                                      Return Документ.SelectionFont.Size & " " & Документ.SelectionFont.Style.ToString
+                                                                  End Function).ToList)
+        Выполнить(Sub()
+                      Документ.Select(4, 3)
+                      Документ.SelectionFont = New Font(Документ.Font.FontFamily, 20)
+                  End Sub)
+        For Each стиль In {"Bold, Italic, Underline", "Regular"}
+            Выполнить(AddressOf Документ.SelectAll)
+            Нажать(Окно10ИнструментЖирный0)
+            Нажать(Окно10ИнструментКурсив0)
+            Нажать(Окно10ИнструментПодчеркнутый0)
+            Assert.Equal({"8,25 " & стиль, "20 " & стиль}, буквы())
+        Next
     End Sub
 
     <Fact>
@@ -234,12 +259,23 @@ Public Class WordTests
     End Sub
 
     <Fact>
-    Public Sub Отступ_и_выравнивание()
+    Public Sub Отступ_сохраняется_не_меньше_0_и_выравнивание()
+        Dim rtf = Path.Combine(Папка, "о.rtf")
         Нажать(Окно10ИнструментСдвигПраво0)
         Нажать(Окно10ИнструментСдвигПраво0)
         Assert.Equal(10, Документ.SelectionIndent)
         Нажать(Окно10ИнструментСдвигЛево0)
+        Ответить("Save", rtf)
+        Нажать(Окно10ИнструментСохранить0)
+        Выполнить(Sub() Документ.SelectionIndent = 0)
+        Ответить("Open", rtf)
+        Нажать(Окно10ИнструментОткрыть0)
         Assert.Equal(5, Документ.SelectionIndent)
+        Нажать(Окно10ИнструментСдвигЛево0)
+        Нажать(Окно10ИнструментСдвигЛево0)
+        Assert.Equal(0, Документ.SelectionIndent)
+        Нажать(Окно10ИнструментСохранить0)
+        Assert.Contains("\li0", File.ReadAllText(rtf))
         Нажать(Окно10ИнструментТекстЦентр0)
         Assert.Equal(HorizontalAlignment.Center, Документ.SelectionAlignment)
         Нажать(Окно10ИнструментТекстСправа0)

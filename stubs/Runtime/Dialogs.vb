@@ -75,13 +75,15 @@ End Class
 
 ''' <summary>
 ''' Prints a text document of its own form, given by its short name: the text in its fonts and
-''' colours, wrapped to the page, on as many pages as it takes.
+''' colours, wrapped to the page, on as many pages as it takes. The pages are laid out on one
+''' measure, so that each printed page holds what the preview shows on it.
 ''' </summary>
 Public Class runPrD
     Inherits runDialog
     Public PrintDocument As String = ""
     Private Kuski As List(Of Tuple(Of String, Font, Color))
     Private Nomer As Integer
+    Private Mera As Graphics
 
     Private Function Dokument() As PrintDocument
         Dim d As New PrintDocument
@@ -115,21 +117,25 @@ Public Class runPrD
         Next
         rt.Select(start, length)
         Nomer = 0
+        Mera = Graphics.FromImage(New Bitmap(1, 1))
     End Sub
 
     Private Sub Stranica(ByVal sender As Object, ByVal e As PrintPageEventArgs)
         Dim r = e.MarginBounds
         Dim x As Single = r.Left, y As Single = r.Top, line As Single = 0
+        ' Mono's printer Graphics draws in points, while the page's bounds are in hundredths of an
+        ' inch, as the preview draws; the same Graphics serves every page.
+        If Not CType(sender, PrintDocument).PrintController.IsPreview Then e.Graphics.ResetTransform() : e.Graphics.ScaleTransform(0.72F, 0.72F)
         Do While Nomer < Kuski.Count
             Dim k = Kuski(Nomer)
-            Dim w = e.Graphics.MeasureString(k.Item1, k.Item2, PointF.Empty, StringFormat.GenericTypographic).Width
+            Dim w = Mera.MeasureString(k.Item1, k.Item2, PointF.Empty, StringFormat.GenericTypographic).Width
             If k.Item1 = vbLf OrElse (x + w > r.Right AndAlso x > r.Left AndAlso k.Item1.Trim <> "") Then
                 x = r.Left
-                y += If(line = 0, k.Item2.GetHeight(e.Graphics), line)
+                y += If(line = 0, k.Item2.GetHeight(Mera), line)
                 line = 0
                 If k.Item1 = vbLf Then Nomer += 1 : Continue Do
             End If
-            line = Math.Max(line, k.Item2.GetHeight(e.Graphics))
+            line = Math.Max(line, k.Item2.GetHeight(Mera))
             If y + line > r.Bottom AndAlso y > r.Top Then
                 e.HasMorePages = True
                 Return

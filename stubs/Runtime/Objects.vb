@@ -37,7 +37,8 @@ End Class
 
 ''' <summary>
 ''' A rich text document. What Mono's RichTextBox lacks is done here over what it offers: the
-''' indent of the selection's paragraphs, and RTF that keeps letters beyond Latin-1.
+''' indent of the selection's paragraphs, the selection's back colour, and RTF that keeps
+''' letters beyond Latin-1 and each paragraph's indent.
 ''' </summary>
 Public Class runRT
     Inherits RichTextBox
@@ -60,15 +61,37 @@ Public Class runRT
         Return Enumerable.Range(Pole(first, "line_no"), Pole(last, "line_no") - Pole(first, "line_no") + 1).Select(Function(n) metod("GetLine", n)).ToList
     End Function
 
+    ''' <summary>
+    ''' 0 or more, as on Windows: a value below 0 is taken as 0.
+    ''' </summary>
     Public Shadows Property SelectionIndent As Integer
         Get
             Return Stroki.First.GetType.GetProperty("Indent", Vse).GetValue(Stroki.First)
         End Get
         Set(ByVal value As Integer)
             For Each line In Stroki()
-                line.GetType.GetProperty("Indent", Vse).SetValue(line, value)
+                line.GetType.GetProperty("Indent", Vse).SetValue(line, Math.Max(value, 0))
             Next
             GetType(TextBoxBase).GetMethod("CalculateDocument", Vse).Invoke(Me, Nothing)
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Mono's own SelectionBackColor only keeps the value; its document draws a back colour per
+    ''' run. Set on the selection's runs, read from its first letter's.
+    ''' </summary>
+    Public Shadows Property SelectionBackColor As Color
+        Get
+            Dim start = Pole(Pole(Me, "document"), "selection_start")
+            Dim line = Pole(start, "line")
+            Return line.GetType.GetMethod("FindTag", Vse).Invoke(line, {Pole(start, "pos") + 1}).BackColor
+        End Get
+        Set(ByVal value As Color)
+            Dim doc = Pole(Me, "document"), first = Pole(doc, "selection_start"), last = Pole(doc, "selection_end")
+            Dim format = doc.GetType.GetMethod("FormatText", Vse)
+            format.Invoke(doc, {Pole(first, "line"), Pole(first, "pos") + 1, Pole(last, "line"), Pole(last, "pos") + 1, Nothing, Color.Empty, value,
+                          [Enum].Parse(format.GetParameters.Last.ParameterType, "BackColor")})
+            Invalidate()
         End Set
     End Property
 
@@ -82,7 +105,8 @@ Public Class runRT
     End Property
 
     ''' <summary>
-    ''' A part of the text as RTF: its fonts, sizes, styles, colours and each paragraph's alignment.
+    ''' A part of the text as RTF: its fonts, sizes, styles, colours and each paragraph's alignment
+    ''' and indent (in twips, 15 to a pixel).
     ''' </summary>
     Private Function RtfOf(ByVal start As Integer, ByVal length As Integer) As String
         Dim fonts As New List(Of String), colors As New List(Of Color)
@@ -90,7 +114,7 @@ Public Class runRT
         Dim selStart = SelectionStart, selLength = SelectionLength
         For i = start To start + length - 1
             [Select](i, 1)
-            If paragraph Then body.Append("\pard" & {"\ql", "\qr", "\qc"}(SelectionAlignment)) : format = ""
+            If paragraph Then body.Append("\pard" & {"\ql", "\qr", "\qc"}(SelectionAlignment) & "\li" & SelectionIndent * 15) : format = ""
             Dim f = SelectionFont
             If Not fonts.Contains(f.Name) Then fonts.Add(f.Name)
             If Not colors.Contains(SelectionColor) Then colors.Add(SelectionColor)

@@ -185,8 +185,31 @@ Public Class Props
         End Get
     End Property
 
+    ''' <summary>
+    ''' Gives each run of one font in the selection the font that change makes of it, so that a
+    ''' change of one attribute keeps each letter's others; with no selection, the font to type in.
+    ''' </summary>
+    Private Sub Kazhdomu(ByVal change As Func(Of Font, Font))
+        Dim rt As RichTextBox = obj
+        Dim start = rt.SelectionStart, length = rt.SelectionLength, i = start
+        If length = 0 Then rt.SelectionFont = change(Shrift) : Return
+        Do While i < start + length
+            rt.Select(i, 1)
+            Dim f = rt.SelectionFont, k = i + 1
+            Do While k < start + length
+                rt.Select(k, 1)
+                If Not rt.SelectionFont.Equals(f) Then Exit Do
+                k += 1
+            Loop
+            rt.Select(i, k - i)
+            rt.SelectionFont = change(f)
+            i = k
+        Loop
+        rt.Select(start, length)
+    End Sub
+
     Private Sub Stil(ByVal style As FontStyle, ByVal value As String)
-        obj.SelectionFont = New Font(Shrift, If(DaOrNet(value), Shrift.Style Or style, Shrift.Style And Not style))
+        Kazhdomu(Function(f) New Font(f, If(DaOrNet(value), f.Style Or style, f.Style And Not style)))
     End Sub
 
     Public Property SelectionFontBold As String
@@ -230,7 +253,7 @@ Public Class Props
             Return Shrift.FontFamily.Name
         End Get
         Set(ByVal value As String)
-            obj.SelectionFont = New Font(value, Shrift.Size, Shrift.Style)
+            Kazhdomu(Function(f) New Font(value, f.Size, f.Style))
         End Set
     End Property
 
@@ -239,7 +262,7 @@ Public Class Props
             Return Shrift.Size
         End Get
         Set(ByVal value As Object)
-            obj.SelectionFont = New Font(Shrift.FontFamily, CSng(ToDouble(value)), Shrift.Style)
+            Kazhdomu(Function(f) New Font(f.FontFamily, CSng(ToDouble(value)), f.Style))
         End Set
     End Property
 
@@ -254,10 +277,10 @@ Public Class Props
 
     Public Property SelectionBackColor As Color
         Get
-            Return obj.SelectionBackColor
+            Return CType(obj, runRT).SelectionBackColor
         End Get
         Set(ByVal value As Color)
-            obj.SelectionBackColor = value
+            CType(obj, runRT).SelectionBackColor = value
         End Set
     End Property
 
