@@ -91,7 +91,7 @@ Public Class runRT
             Dim format = doc.GetType.GetMethod("FormatText", Vse)
             format.Invoke(doc, {Pole(first, "line"), Pole(first, "pos") + 1, Pole(last, "line"), Pole(last, "pos") + 1, Nothing, Color.Empty, value,
                           [Enum].Parse(format.GetParameters.Last.ParameterType, "BackColor")})
-            Invalidate()
+            GetType(TextBoxBase).GetMethod("CalculateDocument", Vse).Invoke(Me, Nothing)
         End Set
     End Property
 
