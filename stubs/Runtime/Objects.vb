@@ -78,13 +78,14 @@ Public Class runRT
 
     ''' <summary>
     ''' Mono's own SelectionBackColor only keeps the value; its document draws a back colour per
-    ''' run. Set on the selection's runs, read from its first letter's.
+    ''' run. Set on the selection's runs, read from its first letter's (on an empty line, the
+    ''' line's first run's).
     ''' </summary>
     Public Shadows Property SelectionBackColor As Color
         Get
             Dim start = Pole(Pole(Me, "document"), "selection_start")
             Dim line = Pole(start, "line")
-            Return line.GetType.GetMethod("FindTag", Vse).Invoke(line, {Pole(start, "pos") + 1}).BackColor
+            Return If(line.GetType.GetMethod("FindTag", Vse).Invoke(line, {Pole(start, "pos") + 1}), Pole(line, "tags")).BackColor
         End Get
         Set(ByVal value As Color)
             Dim doc = Pole(Me, "document"), first = Pole(doc, "selection_start"), last = Pole(doc, "selection_end")
