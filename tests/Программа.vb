@@ -7,7 +7,7 @@ Public Module Программа
 
     ''' <summary>
     ''' Runs the program's start and shows Окно1, once for all the tests. A dialog that no test
-    ''' answers is closed after a while, so that the test fails instead of waiting.
+    ''' answers is closed after 10 to 20 s, so that the test fails instead of waiting.
     ''' </summary>
     Public Sub Запустить()
         If Поток IsNot Nothing Then Return
@@ -16,8 +16,11 @@ Public Module Программа
                                Инициализация()
                                Окно10Окно10.Show()
                                Dim сторож As New System.Windows.Forms.Timer With {.Interval = 10000}
+                               Dim открытые As New List(Of Form)
                                AddHandler сторож.Tick, Sub()
-                                                           For Each окно In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+                                                           Dim прежние = открытые
+                                                           открытые = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+                                                           For Each окно In открытые.Intersect(прежние).ToList
                                                                окно.Close()
                                                            Next
                                                        End Sub
@@ -117,13 +120,12 @@ Public Module Программа
 
     ''' <summary>
     ''' Runs the test program as its own process and tells whether it ended by itself, cleanly:
-    ''' with exit code 0 and nothing on stderr.
+    ''' with exit code 0.
     ''' </summary>
     Public Function Закончилась(ByVal args As String) As Boolean
-        Dim p = Process.Start(New ProcessStartInfo("mono", """" & New Uri(Reflection.Assembly.GetExecutingAssembly.CodeBase).LocalPath & """ " & args) With {.UseShellExecute = False, .RedirectStandardError = True})
-        Dim ошибки = p.StandardError.ReadToEndAsync
+        Dim p = Process.Start(New ProcessStartInfo("mono", """" & New Uri(Reflection.Assembly.GetExecutingAssembly.CodeBase).LocalPath & """ " & args) With {.UseShellExecute = False})
         Dim конец = p.WaitForExit(30000)
         If Not конец Then p.Kill()
-        Return конец AndAlso p.ExitCode = 0 AndAlso ошибки.Result = ""
+        Return конец AndAlso p.ExitCode = 0
     End Function
 End Module

@@ -108,17 +108,18 @@ Public Class PlayerTests
 
     <Fact>
     Public Sub Секундомер_клавиши_время_и_бегунок()
+        Dim клавиша = Sub(имя As String) Выполнить(Sub()
+                                                          _Полезные_объекты0_Система0.Keyboardkey = имя
+                                                          Поднять(Окно10Секундомер10, "Tick")
+                                                          _Полезные_объекты0_Система0.Keyboardkey = ""
+                                                      End Sub)
         Нажать(Окно10ИнструментПлей0)
         Медиа.PlayPosition = 3000
-        _Полезные_объекты0_Система0.Keyboardkey = "right"
-        Выполнить(Sub() Поднять(Окно10Секундомер10, "Tick"))
-        _Полезные_объекты0_Система0.Keyboardkey = ""
+        клавиша("right")
         Assert.Equal(5500.0, Медиа.PlayPosition)
         Assert.Equal("0:05", Окно10НадписьВремя0.Text)
         Assert.Equal(Окно10НадписьДорожка0.Left + Math.Round(5500 * Окно10НадписьДорожка0.Width / 6000) - 7, Окно10НадписьБегунок0.Left)
-        _Полезные_объекты0_Система0.Keyboardkey = "space"
-        Выполнить(Sub() Поднять(Окно10Секундомер10, "Tick"))
-        _Полезные_объекты0_Система0.Keyboardkey = ""
+        клавиша("space")
         Assert.Equal("Медиа\Pause.png", Окно10ИнструментПлей0.Props.Image)
     End Sub
 
