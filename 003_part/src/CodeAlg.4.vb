@@ -65,6 +65,8 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.ПамятьНомерСтроки").Props.Value = RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.SelectedRows
         Окно10ПамятьДляСозданияПутиФайла0_Changingvalue(Окно10ПамятьДляСозданияПутиФайла0, Nothing)
         RunProj.GetObjFromUniqName("Окно1.ПамятьКопирования").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value
+        ' A plain copy is no cut; Вырезать sets the flag again after this call.
+        RunProj.GetObjFromUniqName("Окно1.ПамятьВырезали").Props.Value = "Нет"
 
         RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Enabled = "Да"
 
@@ -90,7 +92,7 @@ Partial Module CodeAlg
         If (RunProj.isINITIALIZATED) Then : Exit Sub : End If
         Dim Sobyt As New PropertysSobyt(Окно10ИнструментВставить0.MyObj, e, Nothing, "Клик")
 
-        RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Enabled = "Нет"
+        RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Enabled = "Нет"
 
         'Вставить
         RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьКопирования").Props.Value
@@ -126,7 +128,7 @@ Partial Module CodeAlg
         ' The cut flag is cleared even if Stop ended the loop early, so a later paste of the same
         ' list only copies.
         RunProj.GetObjFromUniqName("Окно1.ПамятьВырезали").Props.Value = "Нет"
-        RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Enabled = "Да"
+        RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Enabled = "Да"
         Окно10КнопкаПерейти0_Click(Окно10КнопкаПерейти0, Nothing)
 
 

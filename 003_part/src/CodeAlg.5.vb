@@ -51,9 +51,9 @@ Partial Module CodeAlg
         Dim PSob As New PropertysSobyt(Окно10Таблица10.MyObj, e, , "Изменились размеры")
 
         ' Columns get 50%, 25% and 20% of the table width; a width of 800 gives 400, 200 and 160.
-        GetObjFromUniqName("Окно1.Таблица1").Props.ColumnsWidth(0, Round(GetObjFromUniqName("Окно1.Таблица1").Props.Width * "0,5"))
-        GetObjFromUniqName("Окно1.Таблица1").Props.ColumnsWidth(1, Round(GetObjFromUniqName("Окно1.Таблица1").Props.Width * "0,25"))
-        GetObjFromUniqName("Окно1.Таблица1").Props.ColumnsWidth(2, Round(GetObjFromUniqName("Окно1.Таблица1").Props.Width * "0,2"))
+        GetObjFromUniqName("Окно1.Таблица1").Props.ColumnsWidth(0, Round(GetObjFromUniqName("Окно1.Таблица1").Props.Width * 0.5))
+        GetObjFromUniqName("Окно1.Таблица1").Props.ColumnsWidth(1, Round(GetObjFromUniqName("Окно1.Таблица1").Props.Width * 0.25))
+        GetObjFromUniqName("Окно1.Таблица1").Props.ColumnsWidth(2, Round(GetObjFromUniqName("Окно1.Таблица1").Props.Width * 0.2))
 
 
         '_____________________________________________________________________не менять

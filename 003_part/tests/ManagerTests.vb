@@ -94,11 +94,21 @@ Public Class ManagerTests
                                                         Return Окно10Таблица10.Props.Rows
                                                     End Function))
         Next
+
+        Открыть(Папка)
+        Нажать(Окно10ИнструментКопировать0, 1)
+        Открыть(Path.Combine(Папка, "б", "в"))
+        Выполнить(Sub()
+                      Окно10Окно10.BeginInvoke(Sub() Окно10ИнструментСтоп0.PerformClick())
+                      Окно10ИнструментВставить0.PerformClick()
+                  End Sub)
+        Assert.Empty(Directory.GetFileSystemEntries(Path.Combine(Папка, "б", "в")))
     End Sub
 
     <Fact>
     Public Sub Копировать_и_Вырезать_затем_Вставить()
         Открыть(Папка)
+        Нажать(Окно10ИнструментВырезать0, 1)
         Нажать(Окно10ИнструментКопировать0, 0, 1)
         Assert.Equal(Папка & "\б;" & Папка & "\а.txt", Окно10ПамятьКопирования0.Value)
         Открыть(Цель)

@@ -138,10 +138,11 @@ Public Class PoleznieObj
     End Function
 
     ''' <summary>
-    ''' A drive (a path that is its own root) is neither copied nor deleted, as on Windows.
+    ''' A drive (a path that is its own root) is neither copied nor deleted, as on Windows; nor is
+    ''' "", which a paste or delete reads once Стоп has ended its list.
     ''' </summary>
     Private Shared Function Disk(ByVal path As String) As Boolean
-        Return IO.Path.GetPathRoot(Put(path)) = Put(path)
+        Return path = "" OrElse IO.Path.GetPathRoot(Put(path)) = Put(path)
     End Function
 
     ''' <summary>
