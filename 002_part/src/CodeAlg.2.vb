@@ -1,4 +1,0 @@
-Partial Module CodeAlg
-
-
-End Module
