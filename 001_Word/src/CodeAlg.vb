@@ -61,7 +61,7 @@ Partial Module CodeAlg
     Friend WithEvents Окно10ИнструментЦветТекста20 As New runMMs
     Friend WithEvents Окно10ИнструментЦветВыделения0 As New runMMs
     Friend WithEvents Окно10ИнструментЦветВыделения20 As New runMMs
-    Friend WithEvents Окно10ИнструментРазделитетль30 As New runMMs
+    Friend WithEvents Окно10ИнструментРазделитель30 As New runMMs
     Friend WithEvents Окно10ИнструментЖирный0 As New runMMs
     Friend WithEvents Окно10ИнструментКурсив0 As New runMMs
     Friend WithEvents Окно10ИнструментПодчеркнутый0 As New runMMs
