@@ -184,7 +184,7 @@ Partial Module CodeAlg
         End If
         Dim rngPS As New PropertysSobyt(Окно10ИнструментСдвигПраво0.MyObj, e, Nothing, "Клик")
         ' The indent moves right by a fixed 5. Example: an indent of 10 becomes 15.
-        RunProj.GetObjFromUniqName("Окно1.Текстовый документ1").Props.SelectionIndent = (ToDouble(CStr(RunProj.GetObjFromUniqName("Окно1.Текстовый документ1").Props.SelectionIndent)) + 0 + 5)
+        RunProj.GetObjFromUniqName("Окно1.Текстовый документ1").Props.SelectionIndent = (ToDouble(RunProj.GetObjFromUniqName("Окно1.Текстовый документ1").Props.SelectionIndent) + 5)
         rngPS.Zavershit()
 
     End Sub

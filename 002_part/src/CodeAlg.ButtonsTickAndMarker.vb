@@ -8,8 +8,8 @@ Partial Module CodeAlg
 
         ' Volume rises by 100 and is capped at 1000. From 850 it becomes 950. From 900 or 950 it
         ' becomes 1000, because the sum is not below 1000.
-        If returnBoolean(CType(ToDouble(CType(ToDouble(CType(RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.Volume, String)) + 100, String)) < 1000, String)) Then
-            RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.Volume = ToDouble(CType(RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.Volume, String)) + 100
+        If returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.Volume) + 100 < 1000) Then
+            RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.Volume = ToDouble(RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.Volume) + 100
         Else
             RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.Volume = 1000
         End If
@@ -41,7 +41,7 @@ Partial Module CodeAlg
 
         ' Only a window in the normal state is maximised. Any other state, including minimised,
         ' goes back to normal.
-        If returnBoolean(CType(UCase(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.WindowState) = UCase("нормальный"), String)) Then
+        If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.WindowState) = UCase("нормальный")) Then
             RunProj.GetObjFromUniqName("Окно1.Окно1").Props.WindowState = "развернуто"
         Else
             RunProj.GetObjFromUniqName("Окно1.Окно1").Props.WindowState = "нормальный"
@@ -78,14 +78,14 @@ Partial Module CodeAlg
 
         ' Key names compare without regard to case, and at most one action runs per tick because
         ' the first matching branch wins.
-        If returnBoolean(CType(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьКлавиша").Props.Value) = UCase("right"), String)) Then
+        If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьКлавиша").Props.Value) = UCase("right")) Then
             ' These handlers get Nothing as their event args, so they must not depend on e.
             Call Окно10ИнструментПраво0_Click(Окно10ИнструментПраво0, Nothing)
-        ElseIf returnBoolean(CType(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьКлавиша").Props.Value) = UCase("left"), String)) Then
+        ElseIf returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьКлавиша").Props.Value) = UCase("left")) Then
             Call Окно10ИнструментЛево0_Click(Окно10ИнструментЛево0, Nothing)
-        ElseIf returnBoolean(CType(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьКлавиша").Props.Value) = UCase("space"), String)) Then
+        ElseIf returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьКлавиша").Props.Value) = UCase("space")) Then
             Call Окно10ИнструментПлей0_Click(Окно10ИнструментПлей0, Nothing)
-        ElseIf returnBoolean(CType(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьКлавиша").Props.Value) = UCase("return"), String)) Then
+        ElseIf returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьКлавиша").Props.Value) = UCase("return")) Then
             Call Окно20Медиа10_Doubleclick(Окно20Медиа10, Nothing)
         End If
 
@@ -94,7 +94,7 @@ Partial Module CodeAlg
         ' Marker X is track X plus the play fraction scaled to track width, minus 7. With track X
         ' 20, width 300, TotalPosition 600 and PlayPosition 150 this gives 20 + Round(150 * 0.5) -
         ' 7 = 88.
-        RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X = ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.X, String)) + Props.Round(CType(RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition * (RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.Width / RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.TotalPosition), String)) - 7
+        RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X = ToDouble(RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.X) + Props.Round(RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition * (RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.Width / RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.TotalPosition)) - 7
 
         sobyt.Zavershit()
     End Sub
@@ -144,12 +144,12 @@ Partial Module CodeAlg
 
         Dim sobyt As New PropertysSobyt(Окно10НадписьБегунок0.MyObj, e, Nothing, "Движение курсора")
 
-        If returnBoolean(CType(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value) = UCase("Нажали"), String)) Then
+        If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value) = UCase("Нажали")) Then
             ' The marker follows the mouse, and the play position follows the marker by the
             ' inverse of the tick's formula: with track X 20, width 300 and TotalPosition 600,
             ' marker X 88 gives (88 + 7 - 20) * 2 = 150.
-            RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X = ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X, String)) + (sobyt.ParamyUp(MyZnak & "МЫШЬ X") - RunProj.GetObjFromUniqName("Окно1.ПамятьБегунок").Props.Value)
-            RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition = (ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X, String)) + 7 - RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.X) * (RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.TotalPosition / RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.Width)
+            RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X = ToDouble(RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X) + (sobyt.ParamyUp(MyZnak & "МЫШЬ X") - RunProj.GetObjFromUniqName("Окно1.ПамятьБегунок").Props.Value)
+            RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition = (ToDouble(RunProj.GetObjFromUniqName("Окно1.НадписьБегунок").Props.X) + 7 - RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.X) * (RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.TotalPosition / RunProj.GetObjFromUniqName("Окно1.НадписьДорожка").Props.Width)
         End If
 
         sobyt.Zavershit()

@@ -56,7 +56,7 @@ Public Sub Окно10ИнструментПраво0_Click(ByVal sender As Objec
     If peremens.RunProj.isINITIALIZATED Then Return
     Dim e3 As New PropertysSobyt(Окно10ИнструментПраво0.MyObj, e, Nothing, "Клик")
     ' Steps forward 2500, clamped at TotalPosition: with a total of 10000, 8000 becomes 10000.
-    If peremens.returnBoolean(peremens.ToDouble(peremens.ToDouble(peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition) + 2500) < peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.TotalPosition) Then
+    If peremens.returnBoolean(peremens.ToDouble(peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition) + 2500 < peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.TotalPosition) Then
         peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition = peremens.ToDouble(peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition) + 2500
     Else
         peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.PlayPosition = peremens.RunProj.GetObjFromUniqName("Окно2.Медиа1").Props.TotalPosition

@@ -25,13 +25,13 @@ Partial Module CodeAlg
         ' The counter is 1-based and runs up to the file count, inclusive.
         GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = 1
 
-        While returnBoolean(ToDouble(GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) + 0 <= GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
+        While returnBoolean(ToDouble(GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) <= GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
             Application.DoEvents()
 
 
             GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value, ";", GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)
             GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Delete(GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value)
-            GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) + 0 + 1
+            GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) + 1
         End While
 
 

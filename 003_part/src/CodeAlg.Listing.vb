@@ -13,7 +13,7 @@ RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props
 RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = 1
 ' The counter is a 1-based index into the ";"-separated list and runs up to and including the
 ' count.
-Do While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+0 <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
+Do While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
 ' DoEvents lets other handlers, such as the stop button, run between rows, and lets the percentage
 ' label repaint.
 Application.DoEvents()
@@ -23,21 +23,21 @@ RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunPr
 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rows = RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rows & ", """ & RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value & """ | ""< Диск >"" | ""0"""
 ' With 3 of 8 drives done, this is 37.5 before Props.Round. The last row always shows 100%.
 RunProj.GetObjFromUniqName("Окно1.НадписьЗагрузка").Props.Text = Props.Round(100*(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value / (RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value))) & "%"
-RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+0+1
+RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+1
 Loop
 Else
 RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Getpaths(RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text)
 If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value <> "") then
 RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Splitcount(RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value,";")
 RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = 1
-Do While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+0 <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
+Do While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
 Application.DoEvents()
 RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value,";",RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)
 RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Trimall(RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value)
 RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Getfilenamewithoutextension(RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value)
 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rows = RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rows & ", """ & RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value & """ | ""< Папка >"" | ""0"""
 RunProj.GetObjFromUniqName("Окно1.НадписьЗагрузка").Props.Text = Props.Round(100*(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value / (RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value))) & "%"
-RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+0+1
+RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+1
 Loop
 ' Leaves without listing files when the counter is 99999. The compare is on upper-cased text, so
 ' 99999 matches as "99999".
@@ -50,7 +50,7 @@ RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value = Run
 If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value <> "") then
 RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Splitcount(RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value,";")
 RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = 1
-Do While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+0 <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
+Do While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
 Application.DoEvents()
 RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value,";",RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)
 RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Trimall(RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value)
@@ -63,7 +63,7 @@ RunProj.GetObjFromUniqName("Окно1.ПамятьРазмер").Props.Value = P
 RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Getfilenamewithoutextension(RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value)
 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rows = RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rows & ", """ & RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value & """ | """ & RunProj.GetObjFromUniqName("Окно1.ПамятьРасширения").Props.Value & """ | """ & RunProj.GetObjFromUniqName("Окно1.ПамятьРазмер").Props.Value & """"
 RunProj.GetObjFromUniqName("Окно1.НадписьЗагрузка").Props.Text = Props.Round(100*(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value / (RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value))) & "%"
-RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+0+1
+RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)+1
 Loop
 End If
 End If

@@ -19,33 +19,33 @@ Partial Module CodeAlg
 
 
         ' The counter starts at 1 and runs up to the number of comma-separated entries.
-        While returnBoolean(CStr(ToDouble(CStr(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)) + 0 <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value))
+        While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
 
             Application.DoEvents()
 
             RunProj.GetObjFromUniqName("Окно1.ПамятьНомерСтроки").Props.Value = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.ПамятьФайлы").Props.Value, ",", RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)
 
             ' With an empty folder text only the name is added, and no type.
-            If returnBoolean(CStr(UCase(RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text) = UCase(""))) Then
+            If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text) = UCase("")) Then
                 RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value & RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.ItemValue(RunProj.GetObjFromUniqName("Окно1.ПамятьНомерСтроки").Props.Value, 0)
             Else
                 ' If the folder already ends in "\", no second one is added.
-                If returnBoolean(CStr(UCase(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Chars(RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text, RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Charslength(RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text))) = UCase("\"))) Then
+                If returnBoolean(UCase(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Chars(RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text, RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Charslength(RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text))) = UCase("\")) Then
                     RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value & RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text & RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.ItemValue(RunProj.GetObjFromUniqName("Окно1.ПамятьНомерСтроки").Props.Value, 0)
                 Else
                     RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value & RunProj.GetObjFromUniqName("Окно1.Текст1").Props.Text & "\" & RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.ItemValue(RunProj.GetObjFromUniqName("Окно1.ПамятьНомерСтроки").Props.Value, 0)
                 End If
                 ' Rows whose type column reads "< Папка >" are folders. Any other type is appended
                 ' straight after the name.
-                If returnBoolean(CStr(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.ItemValue(RunProj.GetObjFromUniqName("Окно1.ПамятьНомерСтроки").Props.Value, 1) <> "< Папка >")) Then
+                If returnBoolean(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.ItemValue(RunProj.GetObjFromUniqName("Окно1.ПамятьНомерСтроки").Props.Value, 1) <> "< Папка >") Then
                     RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value & RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.ItemValue(RunProj.GetObjFromUniqName("Окно1.ПамятьНомерСтроки").Props.Value, 1)
                 End If
             End If
 
-            RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(CStr(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)) + 0 + 1
+            RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) + 1
             ' A semicolon is added only when another entry follows, so there is no trailing
             ' separator. Example: rows "3,5" under "C:\Dir" give "C:\Dir\a.txt;C:\Dir\b".
-            If returnBoolean(CStr(ToDouble(CStr(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value)) + 0 <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)) Then
+            If returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value) Then
                 RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьФайл").Props.Value & ";"
             Else
                 Exit While

@@ -102,7 +102,7 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = 1
 
 
-        While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) + 0 <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
+        While returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) <= RunProj.GetObjFromUniqName("Окно1.ПамятьЧислоФайлов").Props.Value)
 
 
             ' Keeps the window responsive and lets a Stop click change the counter mid-paste.
@@ -121,8 +121,7 @@ Partial Module CodeAlg
 
             End If
 
-            ' The "+ 0" keeps this a numeric addition rather than string concatenation.
-            RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) + 0 + 1
+            RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьСчетчик").Props.Value) + 1
         End While
 
         ' The cut flag is cleared even if Stop ended the loop early, so a later paste of the same
