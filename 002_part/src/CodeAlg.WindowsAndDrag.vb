@@ -82,57 +82,57 @@ Partial Module CodeAlg
     End Sub
     Public Sub Окно10Надпись10_Mouseup(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Окно10Надпись10.MouseUp
         ' Events are ignored while RunProj.isINITIALIZATED is set. Every path past this point must
-        ' reach ZNACHEN.Zavershit, so add no early exit after ZNACHEN is created.
+        ' reach sobyt.Zavershit, so add no early exit after sobyt is created.
         If RunProj.isINITIALIZATED Then : Exit Sub : End If
-        Dim ZNACHEN As New PropertysSobyt(Окно10Надпись10.MyObj, e, Nothing, "Отжатие кнопки мыши")
+        Dim sobyt As New PropertysSobyt(Окно10Надпись10.MyObj, e, Nothing, "Отжатие кнопки мыши")
 
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value = ""
         RunProj.GetObjFromUniqName("Окно1.Секундомер1").Props.Start()
 
-        ZNACHEN.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Public Sub Окно10Надпись10_Mouseenter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10Надпись10.MouseEnter
         If RunProj.isINITIALIZATED Then : Exit Sub : End If
-        Dim ZNACHEN As New PropertysSobyt(Окно10Надпись10.MyObj, e, Nothing, "Наведение курсора")
+        Dim sobyt As New PropertysSobyt(Окно10Надпись10.MyObj, e, Nothing, "Наведение курсора")
 
         ' Entering the label always clears the press flag, so a button released outside the label
         ' cannot leave a drag active.
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value = ""
         RunProj.GetObjFromUniqName("Окно1.Секундомер1").Props.Start()
 
-        ZNACHEN.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Public Sub Окно10Надпись10_Mousemove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Окно10Надпись10.MouseMove
         If RunProj.isINITIALIZATED Then : Exit Sub : End If
-        Dim ZNACHEN As New PropertysSobyt(Окно10Надпись10.MyObj, e, Nothing, "Движение курсора")
+        Dim sobyt As New PropertysSobyt(Окно10Надпись10.MyObj, e, Nothing, "Движение курсора")
         ' The window moves only while the press flag holds "Нажали", compared case-insensitively.
         If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value) = UCase("Нажали")) Then
             ' The window shifts by the cursor offset from the press point. Example: window X 100,
             ' pressed at mouse X 20, now at 35, gives new X 115.
-            RunProj.GetObjFromUniqName("Окно1.Окно1").Props.X = ToDouble(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.X) + (ZNACHEN.ParamyUp(MyZnak & "МЫШЬ X") - RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияX").Props.Value)
-            RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Y = ToDouble(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Y) + (ZNACHEN.ParamyUp(MyZnak & "МЫШЬ Y") - RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияY").Props.Value)
+            RunProj.GetObjFromUniqName("Окно1.Окно1").Props.X = ToDouble(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.X) + (sobyt.ParamyUp(MyZnak & "МЫШЬ X") - RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияX").Props.Value)
+            RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Y = ToDouble(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Y) + (sobyt.ParamyUp(MyZnak & "МЫШЬ Y") - RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияY").Props.Value)
 
             ' This runs after Окно1 has moved. Окно2 follows Окно1 plus the offset of "Панель 2",
             ' so the video window stays over that panel.
             RunProj.GetObjFromUniqName("Окно2.Окно2").Props.X = ToDouble(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.X) + RunProj.GetObjFromUniqName("Окно1.Панель 2").Props.X
             RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Y = ToDouble(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Y) + RunProj.GetObjFromUniqName("Окно1.Панель 2").Props.Y
         End If
-        ZNACHEN.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Public Sub Окно10Надпись10_Mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Окно10Надпись10.MouseDown
         If RunProj.isINITIALIZATED Then : Exit Sub : End If
-        Dim ZNACHEN As New PropertysSobyt(Окно10Надпись10.MyObj, e, Nothing, "Нажатие кнопки мыши")
+        Dim sobyt As New PropertysSobyt(Окно10Надпись10.MyObj, e, Nothing, "Нажатие кнопки мыши")
 
         RunProj.GetObjFromUniqName("Окно1.Секундомер1").Props.Stop()
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value = "Нажали"
         ' The press point is stored once per press and is the reference for every later move.
-        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияX").Props.Value = ZNACHEN.ParamyUp(MyZnak & "МЫШЬ X")
-        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияY").Props.Value = ZNACHEN.ParamyUp(MyZnak & "МЫШЬ Y")
+        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияX").Props.Value = sobyt.ParamyUp(MyZnak & "МЫШЬ X")
+        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияY").Props.Value = sobyt.ParamyUp(MyZnak & "МЫШЬ Y")
 
-        ZNACHEN.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 
@@ -142,32 +142,32 @@ Partial Module CodeAlg
     ''' </summary>
     Public Sub Окно10ПанельЮВ0_Mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Окно10ПанельЮВ0.MouseDown
         If RunProj.isINITIALIZATED Then : Exit Sub : End If
-        Dim ZNACHEN As New PropertysSobyt(Окно10ПанельЮВ0.MyObj, e, Nothing, "Нажатие кнопки мыши")
+        Dim sobyt As New PropertysSobyt(Окно10ПанельЮВ0.MyObj, e, Nothing, "Нажатие кнопки мыши")
 
         RunProj.GetObjFromUniqName("Окно1.Секундомер1").Props.Stop()
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value = "Нажали"
-        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияX").Props.Value = ZNACHEN.ParamyUp(MyZnak & "МЫШЬ X")
-        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияY").Props.Value = ZNACHEN.ParamyUp(MyZnak & "МЫШЬ Y")
+        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияX").Props.Value = sobyt.ParamyUp(MyZnak & "МЫШЬ X")
+        RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещенияY").Props.Value = sobyt.ParamyUp(MyZnak & "МЫШЬ Y")
 
-        ZNACHEN.Zavershit()
+        sobyt.Zavershit()
     End Sub
     Public Sub Окно10ПанельЮВ0_Mouseup(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Окно10ПанельЮВ0.MouseUp
         If RunProj.isINITIALIZATED Then : Exit Sub : End If
 
-        Dim ZNACHEN As New PropertysSobyt(Окно10ПанельЮВ0.MyObj, e, Nothing, "Отжатие кнопки мыши")
+        Dim sobyt As New PropertysSobyt(Окно10ПанельЮВ0.MyObj, e, Nothing, "Отжатие кнопки мыши")
 
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value = ""
         RunProj.GetObjFromUniqName("Окно1.Секундомер1").Props.Start()
 
-        ZNACHEN.Zavershit()
+        sobyt.Zavershit()
     End Sub
     Public Sub Окно10ПанельЮВ0_Mouseenter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10ПанельЮВ0.MouseEnter
         If RunProj.isINITIALIZATED Then : Exit Sub : End If
-        Dim ZNACHEN As New PropertysSobyt(Окно10ПанельЮВ0.MyObj, e, Nothing, "Наведение курсора")
+        Dim sobyt As New PropertysSobyt(Окно10ПанельЮВ0.MyObj, e, Nothing, "Наведение курсора")
 
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеремещения").Props.Value = ""
         RunProj.GetObjFromUniqName("Окно1.Секундомер1").Props.Start()
 
-        ZNACHEN.Zavershit()
+        sobyt.Zavershit()
     End Sub
 End Module

@@ -3,7 +3,7 @@ Partial Module CodeAlg
 If RunProj.isINITIALIZATED = True Then
 Exit Sub
 End If
-Dim pns as new PropertysSobyt(Окно10КнопкаПерейти0.MyObj ,e ,Nothing , "Клик")
+Dim Sobyt as new PropertysSobyt(Окно10КнопкаПерейти0.MyObj ,e ,Nothing , "Клик")
 Окно10ИнструментСтоп0_Click(окно10ИнструментСтоп0 ,Nothing)
 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rows = ""
 ' Only a non-empty path lists folders and then files. Files are never listed in the drive branch.
@@ -68,6 +68,6 @@ Loop
 End If
 End If
 ' This runs only when the 99999 check above did not leave early.
-pns.Zavershit()
+Sobyt.Zavershit()
 End Sub
 End Module

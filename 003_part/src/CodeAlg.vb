@@ -75,22 +75,22 @@ Partial Module CodeAlg
 
     Public Sub Окно10Окно10_Created(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10Окно10.Created
         If RunProj.isINITIALIZATED Then Return
-        Dim _p = New PropertysSobyt(Окно10Окно10.MyObj, e, Nothing, "Создание")
+        Dim Sobyt = New PropertysSobyt(Окно10Окно10.MyObj, e, Nothing, "Создание")
 
         Окно10Таблица10_Sizechanged(Окно10Таблица10, Nothing)
         Окно10КнопкаПерейти0_Click(Окно10КнопкаПерейти0, Nothing)
-        _p.Zavershit()
+        Sobyt.Zavershit()
     End Sub
 
     Public Sub Окно10Текст10_Keydown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Окно10Текст10.KeyDown
         If RunProj.isINITIALIZATED Then Return
-        Dim _p = New PropertysSobyt(Окно10Текст10.MyObj, e, Nothing, "Нажатие вниз кнопки")
+        Dim Sobyt = New PropertysSobyt(Окно10Текст10.MyObj, e, Nothing, "Нажатие вниз кнопки")
 
         ' Enter reuses the Go button's handler, so both paths navigate identically.
-        If returnBoolean(UCase(_p.ParamyUp(MyZnak & "НАЖАТАЯ КЛАВИША")) = UCase("enter")) Then
+        If returnBoolean(UCase(Sobyt.ParamyUp(MyZnak & "НАЖАТАЯ КЛАВИША")) = UCase("enter")) Then
             Окно10КнопкаПерейти0_Click(Окно10КнопкаПерейти0, Nothing)
         End If
-        _p.Zavershit()
+        Sobyt.Zavershit()
     End Sub
 
 End Module
